@@ -1707,6 +1707,67 @@ Finish:
             Return False
         End Function
 
+        ''' <summary>
+        ''' Least-squares polynomial through Data with a.Length coefficients, a(0) the constant term,
+        ''' solved from the normal equations. Sets FittingData and SSE and returns R2, or -2 when
+        ''' there are fewer points than coefficients or the system is singular.
+        ''' </summary>
+        Public Function Iapcir(ByRef Data() As System.Drawing.PointF) As Double
+            Dim n As Integer = a.Length
+            Dim np As Integer = Data.Length
+            Dim i, j, k As Integer
+            Dim M(n - 1, n) As Double
+            Dim Temp, YMean, SST As Double
+            FittingData = Data
+            If np < n Then Return -2
+            For k = 0 To np - 1
+                For i = 0 To n - 1
+                    For j = 0 To n - 1
+                        M(i, j) += CDbl(Data(k).X) ^ (i + j)
+                    Next
+                    M(i, n) += Data(k).Y * CDbl(Data(k).X) ^ i
+                Next
+            Next
+            '列主元高斯消元
+            For i = 0 To n - 1
+                k = i
+                For j = i + 1 To n - 1
+                    If Math.Abs(M(j, i)) > Math.Abs(M(k, i)) Then k = j
+                Next
+                If Math.Abs(M(k, i)) < 1.0E-300 Then Return -2
+                For j = i To n
+                    Temp = M(i, j) : M(i, j) = M(k, j) : M(k, j) = Temp
+                Next
+                For k = i + 1 To n - 1
+                    Temp = M(k, i) / M(i, i)
+                    For j = i To n
+                        M(k, j) -= Temp * M(i, j)
+                    Next
+                Next
+            Next
+            For i = n - 1 To 0 Step -1
+                Temp = M(i, n)
+                For j = i + 1 To n - 1
+                    Temp -= M(i, j) * a(j)
+                Next
+                a(i) = Temp / M(i, i)
+            Next
+            SSE = 0
+            For k = 0 To np - 1
+                Temp = 0
+                For i = 0 To n - 1
+                    Temp += a(i) * CDbl(Data(k).X) ^ i
+                Next
+                SSE += (Data(k).Y - Temp) ^ 2
+                YMean += Data(k).Y / np
+            Next
+            For k = 0 To np - 1
+                SST += (Data(k).Y - YMean) ^ 2
+            Next
+            If SST = 0 Then Return 1
+            Return 1 - SSE / SST
+        End Function
+
         Public Function CalculateFinialData(ByRef OD(,) As Double, ByRef Con(,) As Double, ByVal FitModule As Integer) As Boolean
             Dim col As Integer
             Dim ODValue As Double
@@ -1849,6 +1910,71 @@ Finish:
         Private Lxy As Double
         Private Lyy As Double
 
+        ''' <summary>
+        ''' Fits Y = a(1)·X + a(0), X from each standard's concentration and Y from its OD (percent
+        ''' of OD_0 with B/B0), both transformed as LogFlag says. Standards whose transform is
+        ''' undefined are left out; FittingData holds the points fitted, in StdList order.
+        ''' </summary>
+        Public Function CurveFit(ByVal StdList() As stStd, ByVal IsWithB_B0 As Boolean, ByVal LogFlag As enuLogFlag) As Boolean
+            Dim i, n As Integer
+            Dim x, y As Double
+            Dim XLog, YLog As Integer '0 不变换, 1 lg, 2 ln
+            Select Case LogFlag
+                Case enuLogFlag.None : XLog = 0 : YLog = 0
+                Case enuLogFlag.lgX : XLog = 1 : YLog = 0
+                Case enuLogFlag.lgY : XLog = 0 : YLog = 1
+                Case enuLogFlag.lgXY : XLog = 1 : YLog = 1
+                Case enuLogFlag.lnX : XLog = 2 : YLog = 0
+                Case enuLogFlag.LnY : XLog = 0 : YLog = 2
+                Case enuLogFlag.lnXY : XLog = 2 : YLog = 2
+                Case enuLogFlag.lgXlnY : XLog = 1 : YLog = 2
+                Case enuLogFlag.lnXlgY : XLog = 2 : YLog = 1
+                Case Else
+                    Return False
+            End Select
+            If IsWithB_B0 Then
+                OD_0 = 0
+                For i = 0 To StdList.Length - 1
+                    If StdList(i).TargetValue = 0 Then
+                        OD_0 += StdList(i).ODValue
+                        n += 1
+                    End If
+                Next
+                If n = 0 OrElse OD_0 = 0 Then Return False
+                OD_0 = OD_0 / n
+            End If
+            Sum_x = 0 : Sum_xx = 0 : Sum_y = 0 : Sum_yy = 0 : Sum_xy = 0
+            n = 0
+            ReDim FittingData(-1)
+            For i = 0 To StdList.Length - 1
+                x = StdList(i).TargetValue
+                y = StdList(i).ODValue
+                If IsWithB_B0 Then y = y * 100 / OD_0
+                If (XLog > 0 AndAlso x <= 0) OrElse (YLog > 0 AndAlso y <= 0) Then Continue For
+                If XLog = 1 Then x = Math.Log10(x) Else If XLog = 2 Then x = Math.Log(x)
+                If YLog = 1 Then y = Math.Log10(y) Else If YLog = 2 Then y = Math.Log(y)
+                ReDim Preserve FittingData(n)
+                FittingData(n) = New System.Drawing.PointF(x, y)
+                n += 1
+                Sum_x += x : Sum_xx += x * x : Sum_y += y : Sum_yy += y * y : Sum_xy += x * y
+            Next
+            If n < 2 Then Return False
+            Lxx = Sum_xx - Sum_x * Sum_x / n
+            Lxy = Sum_xy - Sum_x * Sum_y / n
+            Lyy = Sum_yy - Sum_y * Sum_y / n
+            If Lxx = 0 Then Return False
+            a(1) = Lxy / Lxx
+            a(0) = (Sum_y - a(1) * Sum_x) / n
+            SSE = Lyy - a(1) * Lxy
+            If Lyy = 0 Then R2 = 1 Else R2 = Lxy * Lxy / (Lxx * Lyy)
+            AxisNameX = Choose(XLog + 1, "X(浓度)", "X(lg浓度)", "X(ln浓度)")
+            AxisNameY = Choose(YLog + 1, "Y(OD)", "Y(lgOD)", "Y(lnOD)")
+            If IsWithB_B0 Then AxisNameY = AxisNameY.Replace("OD", "B/B0%")
+            GongShi = ("Y=" & Math.Round(a(1), EPS_Num) & "X+" & Math.Round(a(0), EPS_Num)).Replace("+-", "-")
+            GongShiMemo = "X=" & Mid(AxisNameX, 3, Len(AxisNameX) - 3) & ",Y=" & Mid(AxisNameY, 3, Len(AxisNameY) - 3)
+            Return True
+        End Function
+
         Public Function CalculateFinialData(ByRef OD(,) As Double, ByRef Con(,) As Double, ByVal IsWithB_B0 As Boolean, ByVal LogFlag As enuLogFlag) As Boolean
             Dim col As Integer
             ' Data refers to the same array as OD, not a copy. With IsWithB_B0, the caller's OD
@@ -1959,6 +2085,51 @@ Finish:
         Private Lxy As Double
         Private Lyy As Double
 
+        ''' <summary>
+        ''' OD_0 is the mean OD of the zero standard. Each nonzero standard, in StdList order, gives
+        ''' X = lg(c) and Y = ln(OD/(OD_0 - OD)); the fit is Y = a(1)·X + a(0).
+        ''' </summary>
+        Public Function CurveFit(ByVal StdList() As stStd) As Boolean
+            Dim i, n As Integer
+            Dim x, y As Double
+            OD_0 = 0
+            For i = 0 To StdList.Length - 1
+                If StdList(i).TargetValue = 0 Then
+                    OD_0 += StdList(i).ODValue
+                    n += 1
+                End If
+            Next
+            If n = 0 Then Return False
+            OD_0 = OD_0 / n
+            Sum_x = 0 : Sum_xx = 0 : Sum_y = 0 : Sum_yy = 0 : Sum_xy = 0
+            n = 0
+            ReDim FittingData(-1)
+            For i = 0 To StdList.Length - 1
+                If StdList(i).TargetValue = 0 Then Continue For
+                If StdList(i).TargetValue < 0 OrElse StdList(i).ODValue <= 0 OrElse StdList(i).ODValue >= OD_0 Then Return False
+                x = Math.Log10(StdList(i).TargetValue)
+                y = Math.Log(StdList(i).ODValue / (OD_0 - StdList(i).ODValue))
+                ReDim Preserve FittingData(n)
+                FittingData(n) = New System.Drawing.PointF(x, y)
+                n += 1
+                Sum_x += x : Sum_xx += x * x : Sum_y += y : Sum_yy += y * y : Sum_xy += x * y
+            Next
+            If n < 2 Then Return False
+            Lxx = Sum_xx - Sum_x * Sum_x / n
+            Lxy = Sum_xy - Sum_x * Sum_y / n
+            Lyy = Sum_yy - Sum_y * Sum_y / n
+            If Lxx = 0 Then Return False
+            a(1) = Lxy / Lxx
+            a(0) = (Sum_y - a(1) * Sum_x) / n
+            SSE = Lyy - a(1) * Lxy
+            If Lyy = 0 Then R2 = 1 Else R2 = Lxy * Lxy / (Lxx * Lyy)
+            GongShi = ("Y=" & Math.Round(a(1), EPS_Num) & "X+" & Math.Round(a(0), EPS_Num)).Replace("+-", "-")
+            GongShiMemo = "X=lg(浓度),Y=ln(OD/(OD0-OD)),OD0=" & Math.Round(OD_0, EPS_OD)
+            AxisNameX = "X(lg浓度)"
+            AxisNameY = "Y(logit OD)"
+            Return True
+        End Function
+
         Public Function CalculateFinialData(ByRef OD(,) As Double, ByRef Con(,) As Double) As Boolean
             Try
                 Dim row, col As Integer
@@ -1995,6 +2166,19 @@ Finish:
         M_Polynomial_B = 5
         M_4PL_A = 6
         M_4PL_B = 7
+    End Enum
+
+    ''' <summary>
+    ''' Curve kinds that CurveShower.LoadCurveData draws, numbered as stSysSolution.DataFitting.
+    ''' </summary>
+    Public Enum FitPower As Integer
+        Linear = 0
+        AiJian_Relation = 2
+        SanDian_Qulian = 3
+        N_ORDER_Relation = 4
+        TWO_ORDER_Relation = 5
+        Logistice_A = 6
+        Logistice_B = 7
     End Enum
 
     Public Enum enuLogFlag As Integer

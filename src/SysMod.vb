@@ -124,6 +124,26 @@ err_handle:
         End Function
     End Structure
 
+    ''' <summary>
+    ''' Reader status codes that frmMain.ReaderStatusChanged shows; the readers' enuMStatus
+    ''' (DisConnect, Waiting, Ready) raises the same numbers.
+    ''' </summary>
+    Public Enum MK3Status As Integer
+        eErrOffline = 0
+        eActive = 1
+        eNoError = 2
+    End Enum
+
+    ''' <summary>
+    ''' Values of stSysSolution.MeasureMod: one read; two filters, first minus second; two timed
+    ''' reads, later minus earlier.
+    ''' </summary>
+    Public Enum enuMeasureMod As Short
+        BiChromatic = 0
+        DC = 1
+        CD = 2
+    End Enum
+
     Public Structure stCmd
         Public CmdStr As String '命令本身
         Public MaxExeTime As Integer '最大执行时间。

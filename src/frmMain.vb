@@ -447,7 +447,7 @@ Public Class frmMain
                     Dim SolInfo As New DirectoryInfo(SolutionPathDefaults)
 
                     Dim SolFiles() As FileInfo
-                    SolFiles = SolInfo.GetFiles("*.sol")
+                    SolFiles = SolInfo.GetFiles("*.Sol")
                     With mnuLoadSetting
                         .DropDownItems.Clear()
                         Dim fi As FileInfo

@@ -679,7 +679,7 @@ L1:
             tmpSol = Nothing
             tmpSol_Backup = tmpSol
             di = New DirectoryInfo(SolutionPathDefaults)
-            fi = di.GetFiles("*.sol")
+            fi = di.GetFiles("*.Sol")
             With cmbSolution
                 .Items.Clear()
                 For Each fis In fi

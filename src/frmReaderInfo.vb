@@ -1,0 +1,3 @@
+Public Class frmReaderInfo
+
+End Class
