@@ -18,7 +18,15 @@ Partial Class frmReaderInfo
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.txtReaderInfo = New System.Windows.Forms.TextBox
+        Me.btnOK = New System.Windows.Forms.Button
         Me.SuspendLayout()
+        '
+        'btnOK
+        '
+        Me.btnOK.DialogResult = System.Windows.Forms.DialogResult.OK
+        Me.btnOK.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.btnOK.Name = "btnOK"
+        Me.btnOK.Text = "确定"
         '
         'txtReaderInfo
         '
@@ -30,8 +38,11 @@ Partial Class frmReaderInfo
         '
         'frmReaderInfo
         '
+        Me.AcceptButton = Me.btnOK
+        Me.CancelButton = Me.btnOK
         Me.ClientSize = New System.Drawing.Size(360, 200)
         Me.Controls.Add(Me.txtReaderInfo)
+        Me.Controls.Add(Me.btnOK)
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.Name = "frmReaderInfo"
@@ -41,5 +52,6 @@ Partial Class frmReaderInfo
         Me.PerformLayout()
 
     End Sub
+    Friend WithEvents btnOK As System.Windows.Forms.Button
     Friend WithEvents txtReaderInfo As System.Windows.Forms.TextBox
 End Class
