@@ -399,7 +399,7 @@ Public Class clsDataInputOutput
             End Try
 
             ''修改新工作簿的名称和内容
-            mysheets.Name = Today
+            mysheets.Name = Today.ToString("yyyy-MM-dd")
             '修改固定数据
             Try
                 tmpExcelName = arrModSetting(1, 2)
