@@ -18,7 +18,7 @@ Module ModCalculate
     Public a() As Double                '拟合后的多项式系数数组，第一项是常数项。按照列升幂排列
     ''' <summary>
     ''' This is set from the logit-log fit. CalSingleValue uses it as the upper bound in OD/(OD_0 -
-    ''' OD).
+    ''' OD), and as the zero standard's OD for the linear fit with B/B0.
     ''' </summary>
     Public OD_0 As Double
     Public FittingData() As System.Drawing.PointF
@@ -124,25 +124,28 @@ Module ModCalculate
                         Value = OD / (CutOffValue)
                     End If
                 Case enuCalMethod.M_Linear '线性回归
+                    ' The fit is Y = a(1)·X + a(0) with X from the concentration and Y from the OD
+                    ' (percent of OD_0 with B/B0), inverted as clsLinearFitting.CalculateFinialData.
+                    If CurrentSolution.WithB_B0 Then OD = OD * 100 / OD_0
                     Select Case CurrentSolution.LogFormat
-                        Case 0 'Y=aX+b
-                            Value = a(1) * OD + a(0)
-                        Case 1 'Y=lg(X)
-                            Value = a(1) * Math.Log10(OD) + a(0)
-                        Case 2 'LgY=aX+b
-                            Value = 10.0 ^ (a(1) * OD + a(0))
-                        Case 3 'LgY=algX+b
-                            Value = 10.0 ^ (a(1) * Math.Log10(OD) + a(0))
-                        Case 4 'Y=alnX+b
-                            Value = a(1) * Math.Log(OD) + a(0)
-                        Case 5 'lnY=aX+b
-                            Value = Math.E ^ (a(1) * OD + a(0))
-                        Case 6 'lnY=alnX+b
-                            Value = Math.E ^ (a(1) * Math.Log(OD) + a(0))
-                        Case 7 'lnY=algX+b
-                            Value = Math.E ^ (a(1) * Math.Log10(OD) + a(0))
-                        Case 8
-                            Value = 10 ^ (a(1) * Math.Log(OD) + a(0))
+                        Case 0 'X=c,Y=OD
+                            Value = (OD - a(0)) / a(1)
+                        Case 1 'X=lgc,Y=OD
+                            Value = 10.0 ^ ((OD - a(0)) / a(1))
+                        Case 2 'X=c,Y=lgOD
+                            Value = (Math.Log10(OD) - a(0)) / a(1)
+                        Case 3 'X=lgc,Y=lgOD
+                            Value = 10.0 ^ ((Math.Log10(OD) - a(0)) / a(1))
+                        Case 4 'X=lnc,Y=OD
+                            Value = Math.E ^ ((OD - a(0)) / a(1))
+                        Case 5 'X=c,Y=lnOD
+                            Value = (Math.Log(OD) - a(0)) / a(1)
+                        Case 6 'X=lnc,Y=lnOD
+                            Value = Math.E ^ ((Math.Log(OD) - a(0)) / a(1))
+                        Case 7 'X=lgc,Y=lnOD
+                            Value = 10 ^ ((Math.Log(OD) - a(0)) / a(1))
+                        Case 8 'X=lnc,Y=lgOD
+                            Value = Math.E ^ ((Math.Log10(OD) - a(0)) / a(1))
                     End Select
                 Case enuCalMethod.M_Polynomial_A   '三次曲线A
                     'Y = aX^3 + bX^2 + cX + d(纵轴为浓度)
@@ -150,10 +153,8 @@ Module ModCalculate
                         Value = Value + a(j) * OD ^ j
                     Next
                 Case enuCalMethod.M_Polynomial_B   '三次曲线B
-                    'Y = aX^3 + bX^2 + cX + d(横轴为浓度)
-                    For k = 0 To a.Length - 1
-                        Value = Value + a(k) * OD ^ k
-                    Next
+                    'Y = aX^3 + bX^2 + cX + d(横轴为浓度), solved for X as clsPolynomial.CalculateFinialData does
+                    Value = New clsShengjin(a(3), a(2), a(1), a(0) - OD).X1
                 Case enuCalMethod.M_LogitLog
                     ' OD_0 bounds the OD, and a negative ratio (OD above OD_0) gives 0. Otherwise
                     ' ln(OD/(OD_0-OD)) = a(0) + a(1)·log10(conc) is solved for conc.
@@ -519,6 +520,7 @@ LocalERR:
                 IsDataFitted = lf.CurveFit(StdList, CurrentSolution.WithB_B0, fl)
                 R2 = lf.R2
                 a = lf.a
+                OD_0 = lf.OD_0
                 GongShi = lf.GongShi
                 GongShiMemo = lf.GongShiMemo
                 OtherMemo = ""
@@ -1717,15 +1719,20 @@ Finish:
             Dim np As Integer = Data.Length
             Dim i, j, k As Integer
             Dim M(n - 1, n) As Double
-            Dim Temp, YMean, SST As Double
+            Dim Temp, YMean, SST, Scale As Double
             FittingData = Data
             If np < n Then Return -2
+            '以最大的|X|把X缩到[-1,1]内解方程，各项量级相当，奇异的方程组才能从主元上看出来
+            For k = 0 To np - 1
+                Scale = Math.Max(Scale, Math.Abs(Data(k).X))
+            Next
+            If Scale = 0 Then Return -2
             For k = 0 To np - 1
                 For i = 0 To n - 1
                     For j = 0 To n - 1
-                        M(i, j) += CDbl(Data(k).X) ^ (i + j)
+                        M(i, j) += (Data(k).X / Scale) ^ (i + j)
                     Next
-                    M(i, n) += Data(k).Y * CDbl(Data(k).X) ^ i
+                    M(i, n) += Data(k).Y * (Data(k).X / Scale) ^ i
                 Next
             Next
             '列主元高斯消元
@@ -1734,7 +1741,7 @@ Finish:
                 For j = i + 1 To n - 1
                     If Math.Abs(M(j, i)) > Math.Abs(M(k, i)) Then k = j
                 Next
-                If Math.Abs(M(k, i)) < 1.0E-300 Then Return -2
+                If Math.Abs(M(k, i)) < 1.0E-10 * np Then Return -2
                 For j = i To n
                     Temp = M(i, j) : M(i, j) = M(k, j) : M(k, j) = Temp
                 Next
@@ -1751,6 +1758,9 @@ Finish:
                     Temp -= M(i, j) * a(j)
                 Next
                 a(i) = Temp / M(i, i)
+            Next
+            For i = 0 To n - 1
+                a(i) = a(i) / Scale ^ i
             Next
             SSE = 0
             For k = 0 To np - 1
@@ -1977,10 +1987,9 @@ Finish:
 
         Public Function CalculateFinialData(ByRef OD(,) As Double, ByRef Con(,) As Double, ByVal IsWithB_B0 As Boolean, ByVal LogFlag As enuLogFlag) As Boolean
             Dim col As Integer
-            ' Data refers to the same array as OD, not a copy. With IsWithB_B0, the caller's OD
-            ' array is therefore overwritten with percent-of-B0 values. For example, an OD of 0.8
-            ' with OD_0 of 1.6 becomes 50.
-            Dim Data(,) As Double = OD
+            ' Data is a copy of OD, so with IsWithB_B0 the percent-of-B0 values (an OD of 0.8
+            ' with OD_0 of 1.6 becomes 50) leave the caller's OD array as it was.
+            Dim Data(,) As Double = OD.Clone
             Dim row As Integer
             If IsWithB_B0 Then
                 For row = 0 To 7
