@@ -126,9 +126,9 @@ Public Class frmMain
         mViewCon.Enabled = False
 
         Select Case CurrentSolution.DataFitting
-            ' Only fitting modes 1 to 6 produce concentrations. Any other mode falls back to the
+            ' Only fitting modes 1 to 7 produce concentrations. Any other mode falls back to the
             ' OD view, which also resets the menu checks and buttons.
-            Case 1, 2, 3, 4, 5, 6
+            Case 1, 2, 3, 4, 5, 6, 7
                 EiaDV.LoadEiaData(FinialData_VL, FinialData_VL, CurrentSolution.PositiveOperator, PositiveMinValue, CurrentSolution.NegativeOperator, NegativeMaxValue)
             Case Else
                 ShowEia_OD()
