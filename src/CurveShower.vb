@@ -237,14 +237,14 @@ Public Class CurveShower
                     GetGridSet(MaxValueY, GridY, UnitCount)
                     ' StartUnitY is negative and rounded to whole grids. UnitCount then becomes
                     ' the full span of grids from StartUnitY to EndUnitY.
-                    StartUnitY = -MinValueY / GridY
+                    StartUnitY = Math.Floor(MinValueY / GridY)
                     EndUnitY = UnitCount
                     UnitCount = EndUnitY - StartUnitY   '新的意义
                     SideBlack = g.MeasureString(EndUnitY * UnitCount, txtFont).Width
                 Else
                     GetGridSet(-MinValueY, GridY, UnitCount)
                     StartUnitY = -UnitCount
-                    EndUnitY = MaxValueY / GridY
+                    EndUnitY = Math.Ceiling(MaxValueY / GridY)
                     UnitCount = EndUnitY - StartUnitY   '新的意义
                     SideBlack = g.MeasureString(-StartUnitY * UnitCount, txtFont).Width
                 End If
@@ -276,18 +276,18 @@ Public Class CurveShower
             Else
                 If MaxValueX > -MinValueX Then
                     GetGridSet(MaxValueX, GridX, UnitCount)
-                    StartUnitX = -MinValueX / GridX
+                    StartUnitX = Math.Floor(MinValueX / GridX)
                     EndUnitX = UnitCount
                     UnitCount = EndUnitX - StartUnitX '新的意义
                 Else
                     GetGridSet(-MinValueX, GridX, UnitCount)
                     StartUnitX = -UnitCount
-                    EndUnitX = MaxValueX / GridX
+                    EndUnitX = Math.Ceiling(MaxValueX / GridX)
                     UnitCount = EndUnitX - StartUnitX '新的意义
                 End If
                 'StartUnitX EndUnitX 已经有
                 ScaleX = (Me.Width - Margin_Left - Margin_Right) / (GridX * UnitCount)
-                OriginPoint.X = Margin_Left - ScaleX * MinValueX - g.MeasureString(MinValueY, txtFont).Width
+                OriginPoint.X = Margin_Left - ScaleX * StartUnitX * GridX
             End If
 
             Select Case CurrentSolution.DataFitting  '首先判断图像种类
@@ -370,6 +370,21 @@ Public Class CurveShower
     End Function
 
 #End Region
+
+    Sub New()
+        ' Pens, fonts and margins come first, so the Resize that InitializeComponent raises can draw.
+        AxisPen = New Pen(Color.Black, 2)
+        GridPen = New Pen(Color.DarkGray, 1)
+        LinePen = New Pen(Color.Blue, 2)
+        PointPen = New Pen(Color.Red, 2)
+        TittleFont = New Font("宋体", 14, FontStyle.Bold)
+        txtFont = New Font("宋体", 10)
+        Margin_Top = TittleFont.Height + 2 * txtFont.Height + 20
+        Margin_Bottom = 2 * txtFont.Height + 20
+        Margin_Left = 40
+        Margin_Right = 20
+        InitializeComponent()
+    End Sub
 
 #Region " 成员函数 "
     ''' <summary>
