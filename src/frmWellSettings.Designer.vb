@@ -24,11 +24,13 @@ Partial Class frmWellSettings
         '
         Me.EiaDV.Dock = System.Windows.Forms.DockStyle.Fill
         Me.EiaDV.Name = "EiaDV"
+        Me.EiaDV.Size = New System.Drawing.Size(640, 400)
         '
         'frmWellSettings
         '
         Me.ClientSize = New System.Drawing.Size(640, 400)
         Me.Controls.Add(Me.EiaDV)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedToolWindow
         Me.MinimizeBox = False
         Me.Name = "frmWellSettings"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
