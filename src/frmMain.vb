@@ -207,9 +207,9 @@ Public Class frmMain
                 With Me.mnuRecentData
                     .DropDownItems.Clear()
                     For i = 0 To myList.Count - 1
-                        ' A ":\" marks an absolute drive path. Anything else is taken as relative
-                        ' to DataPathDefaults, matching how ReFreshDataHistory writes entries.
-                        If InStr(myList(i), ":\", CompareMethod.Binary) > 0 Then '完整路径
+                        ' A rooted path (a drive path, or "/" here) is absolute. Anything else is
+                        ' taken as relative to DataPathDefaults, as ReFreshDataHistory writes entries.
+                        If Path.IsPathRooted(myList(i)) Then '完整路径
                             SysInfo = New FileInfo(myList(i)) '初始化子目录FileInfo类
                         Else '相对路径、文件名
                             SysInfo = New FileInfo(DataPathDefaults & myList(i))

@@ -29,6 +29,9 @@ Public Class JobsDataTests
             Main.mnuRecentData.DropDownItems.Cast(Of ToolStripItem).Single(Function(i) i.Text = "first.txt").PerformClick()
             Assert.Equal(PlateOD(3, 5), FinialData_OD(3, 5))
             Assert.Equal(3, b.Texts.Where(Function(t) t = "数据载入: 数据已载入！").Count)
+            ' At the next start the history is read back, absolute paths included.
+            Main.GetType().GetMethod("LoadDataHistory", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Main, Nothing)
+            Assert.Equal({"second.txt", "first.txt"}, Main.mnuRecentData.DropDownItems.Cast(Of ToolStripItem).Select(Function(i) i.Text))
         End Using
     End Sub
 
