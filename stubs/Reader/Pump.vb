@@ -1,7 +1,6 @@
 ' Stand-in for the part of the .NET serial port that Mono lacks: Mono's SerialPort never raises
 ' DataReceived. A worker thread, as on .NET, raises it through SerialPort's own OnDataReceived for
-' each open port it is given whenever bytes are waiting, and not again for bytes its handler leaves
-' unread until more arrive.
+' each open port it is given whenever bytes are waiting.
 Imports System.Reflection
 
 Public Class Pump
@@ -10,7 +9,7 @@ Public Class Pump
     Private Shared ReadOnly Raise As MethodInfo = GetType(SerialPort).GetMethod("OnDataReceived", BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, New Type() {GetType(SerialDataReceivedEventArgs)}, Nothing)
     Private Shared ReadOnly Chars As Object = Activator.CreateInstance(GetType(SerialDataReceivedEventArgs), BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, New Object() {SerialData.Chars}, Nothing)
     Private ReadOnly Ports As Func(Of IEnumerable(Of SerialPort))
-    Private ReadOnly Seen As New Dictionary(Of SerialPort, Integer)
+    Private ReadOnly Seen As New Dictionary(Of SerialPort, Date)
     Private ReadOnly Worker As Thread
     Private Stopping As Boolean
 
@@ -34,19 +33,16 @@ Public Class Pump
 
     ''' <summary>
     ''' Raises DataReceived on the calling thread when bytes are waiting. Bytes that a handler leaves
-    ''' unread twice over raise it again only once more arrive.
+    ''' unread are offered again only after a pause, so an unread buffer is not raised on every round.
     ''' </summary>
     Public Sub Raised(ByVal sp As SerialPort)
         Dim n As Integer = If(sp.IsOpen, sp.BytesToRead, 0)
-        Dim seenBefore As Integer = -1
-        Seen.TryGetValue(sp, seenBefore)
-        If n = 0 Then Seen.Remove(sp)
-        If n = 0 OrElse seenBefore = n Then Return
+        Dim notBefore As Date
+        If n = 0 OrElse (Seen.TryGetValue(sp, notBefore) AndAlso Now < notBefore) Then Return
         Raise.Invoke(sp, New Object() {Chars})
-        ' The same count after the handler may be new bytes that came in while it read, so only a
-        ' second unchanged raise counts as bytes left unread.
-        Dim after As Integer = If(sp.IsOpen, sp.BytesToRead, 0)
-        Seen(sp) = If(after <> n, -1, If(seenBefore = -2, n, -2))
+        ' The same count after the handler may also be new bytes that came in while it read (a
+        ' reply as long as the last), so those are offered again after the pause too.
+        Seen(sp) = If(sp.IsOpen AndAlso sp.BytesToRead = n, Now.AddMilliseconds(200), Date.MinValue)
     End Sub
 
     Private Sub Run()
