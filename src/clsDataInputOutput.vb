@@ -178,9 +178,9 @@ Public Class clsDataInputOutput
                     xlApp.Quit()                        '小退Excel
 
                     '清除所有在本次处理中产生的COM对象
-                    Marshal.ReleaseComObject(mysheets)
-                    Marshal.ReleaseComObject(mybooks)
-                    Marshal.ReleaseComObject(xlApp)
+                    If Marshal.IsComObject(mysheets) Then Marshal.ReleaseComObject(mysheets)
+                    If Marshal.IsComObject(mybooks) Then Marshal.ReleaseComObject(mybooks)
+                    If Marshal.IsComObject(xlApp) Then Marshal.ReleaseComObject(xlApp)
 
                     xlApp = Nothing
                     mybooks = Nothing
@@ -460,9 +460,9 @@ Public Class clsDataInputOutput
                     xlApp.Workbooks.Close()
                     xlApp.Quit()
 
-                    Marshal.ReleaseComObject(mysheets)
-                    Marshal.ReleaseComObject(xlBook)
-                    Marshal.ReleaseComObject(xlApp)
+                    If Marshal.IsComObject(mysheets) Then Marshal.ReleaseComObject(mysheets)
+                    If Marshal.IsComObject(xlBook) Then Marshal.ReleaseComObject(xlBook)
+                    If Marshal.IsComObject(xlApp) Then Marshal.ReleaseComObject(xlApp)
                     xlApp = Nothing
                     xlBook = Nothing
                     mysheets = Nothing

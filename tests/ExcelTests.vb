@@ -1,7 +1,9 @@
 Imports NPOI.HSSF.UserModel
 Imports NPOI.SS.UserModel
 
+''' <summary>Jobs 8 and 13: an .xls plate loaded and results saved as .xls from the main window.</summary>
 Public Class ExcelTests
+    Inherits JobsTest
 
     Private Shared Function Cell(ByVal s As ISheet, ByVal name As String) As ICell
         Dim r As New NPOI.SS.Util.CellReference(name)
@@ -12,35 +14,20 @@ Public Class ExcelTests
     ' B14:M21 and the info lines from A23 down, tabs widened to five spaces.
     <Fact>
     Public Sub SavedXlsHoldsResultsWhereModSays()
-        IsRegisted = True
-        CurrentSolutionName = "Default"
-        For i As Integer = 0 To 7
-            For j As Integer = 0 To 11
-                FinialData_OD(i, j) = i + j / 100
-                FinialData_VL(i, j) = 10 * i + j
-            Next
-        Next
-        Dim fn As String = Path.Combine(Path.GetTempPath(), "ExcelTests.xls")
-        File.Delete(fn)
-        Dim io As New clsDataInputOutput(fn, 0, 1, True, {"方法" & vbTab & "S/CO", "CutOff 0.1"})
-        Dim done As Boolean
-        AddHandler io.SaveFinished, Sub(f, ok) done = True
-        Using b As New Boxes
-            io.OutPutDataToFile()
-            Dim giveUp As Date = Now.AddSeconds(30)
-            Do Until done OrElse Now > giveUp
-                Application.DoEvents()
-            Loop
-        End Using
-        Using fs As New FileStream(fn, FileMode.Open, FileAccess.Read)
-            Dim s As ISheet = New HSSFWorkbook(fs).GetSheetAt(0)
-            Assert.Equal("Default", Cell(s, "B1").StringCellValue)
-            Assert.Equal(0.0, Cell(s, "B4").NumericCellValue)
-            Assert.Equal(7.11, Cell(s, "M11").NumericCellValue)
-            Assert.Equal(0.0, Cell(s, "B14").NumericCellValue)
-            Assert.Equal(81.0, Cell(s, "M21").NumericCellValue)
-            Assert.Equal("方法     S/CO", Cell(s, "A23").StringCellValue)
-            Assert.Equal("CutOff 0.1", Cell(s, "A24").StringCellValue)
+        Using k As New Kept("History.txt", "Sys.set"), b As New Boxes
+            JobsDataTests.Import(PlateFile("xls.txt"))
+            IsRegisted = True
+            Assert.StartsWith("保存成功: 数据已保存到：", JobsDataTests.SaveAs(b, "results.xls"))
+            Assert.DoesNotContain(b.Texts, Function(t) t.StartsWith("Excel导出错误"))
+            Using fs As New FileStream(Main.dlgSaveFile.FileName, FileMode.Open, FileAccess.Read)
+                Dim s As ISheet = New HSSFWorkbook(fs).GetSheetAt(0)
+                Assert.Equal("Default", Cell(s, "B1").StringCellValue)
+                Assert.Equal(PlateOD(0, 0), Cell(s, "B4").NumericCellValue)
+                Assert.Equal(PlateOD(7, 11), Cell(s, "M11").NumericCellValue)
+                Assert.Equal(Math.Round(FinialData_VL(0, 0), 3), Cell(s, "B14").NumericCellValue, 3)
+                Assert.Equal(Math.Round(FinialData_VL(7, 11), 3), Cell(s, "M21").NumericCellValue, 3)
+                Assert.Equal(Main.txtCalInfo.Lines(0).Replace(vbTab, Space(5)), Cell(s, "A23").StringCellValue)
+            End Using
         End Using
     End Sub
 
@@ -48,8 +35,8 @@ Public Class ExcelTests
     <Theory>
     <InlineData(True)>
     <InlineData(False)>
-    Public Sub XlsPlateFillsOD(ByVal labels As Boolean)
-        Dim fn As String = Path.Combine(Path.GetTempPath(), "ExcelTestsPlate.xls")
+    Public Sub XlsPlateLoadsFromTheMainWindow(ByVal labels As Boolean)
+        Dim fn As String = Scratch("plate.xls")
         Dim book As New HSSFWorkbook
         Dim s As ISheet = book.CreateSheet("Sheet1")
         Dim off As Integer = If(labels, 1, 0)
@@ -58,21 +45,24 @@ Public Class ExcelTests
             Dim r As IRow = s.CreateRow(i + off)
             If labels Then r.CreateCell(0).SetCellValue(Chr(65 + i).ToString())
             For j As Integer = 0 To 11
-                r.CreateCell(j + off).SetCellValue(i + j / 100)
+                r.CreateCell(j + off).SetCellValue(PlateOD(i, j))
             Next
         Next
-        s.GetRow(off).GetCell(off).SetCellValue("1.234*")
+        ' A text cell keeps its leading number.
+        s.GetRow(6 + off).GetCell(4 + off).SetCellValue(PlateOD(6, 4) & "*")
         Using fs As New FileStream(fn, FileMode.Create)
             book.Write(fs)
         End Using
-        Array.Clear(FinialData_OD, 0, FinialData_OD.Length)
-        Using b As New Boxes
-            clsDataInputOutput.LoadEiaDataFromFile(fn)
+        Using k As New Kept("History.txt"), b As New Boxes
+            Main.dlgOpen.FileName = fn
+            Main.mnuLoadDataFromFile.PerformClick()
+            Assert.Equal({"数据载入: 数据已载入！"}, b.Texts)
+            Assert.Equal(PlateOD(6, 4), FinialData_OD(6, 4))
+            Assert.Equal(PlateOD(7, 11), FinialData_OD(7, 11))
+            Assert.Equal(80, FinialData_VL(5, 0), 3)
+            Assert.Equal(fn, Main.txtFilePath.Text)
+            Assert.Contains(Main.mnuRecentData.DropDownItems.Cast(Of ToolStripItem), Function(i) i.Text = "plate.xls")
         End Using
-        Assert.Equal(1.234, FinialData_OD(0, 0))
-        Assert.Equal(0.11, FinialData_OD(0, 11))
-        Assert.Equal(7.0, FinialData_OD(7, 0))
-        Assert.Equal(7.11, FinialData_OD(7, 11))
     End Sub
 
 End Class

@@ -2,7 +2,7 @@
 Public Class JobsDataTests
     Inherits JobsTest
 
-    Private Shared Sub Import(ByVal f As String)
+    Friend Shared Sub Import(ByVal f As String)
         Using New Boxes
             Main.dlgOpen.FileName = f
             Main.mnuLoadDataFromFile.PerformClick()
@@ -59,7 +59,7 @@ Public Class JobsDataTests
     Public Sub CurveImageSavesInEachFormat()
         Dim formats As New Dictionary(Of String, Imaging.ImageFormat) From {
             {"bmp", Imaging.ImageFormat.Bmp}, {"jpg", Imaging.ImageFormat.Jpeg}, {"png", Imaging.ImageFormat.Png},
-            {"gif", Imaging.ImageFormat.Gif}, {"tif", Imaging.ImageFormat.Tiff}}
+            {"gif", Imaging.ImageFormat.Gif}, {"TIFF", Imaging.ImageFormat.Tiff}}
         For Each kv As KeyValuePair(Of String, Imaging.ImageFormat) In formats
             Using b As New Boxes
                 Main.DlgSave.FileName = Scratch("curve." & kv.Key)
@@ -74,7 +74,7 @@ Public Class JobsDataTests
     End Sub
 
     ''' <summary>Saves as the user does: 数据导出 with a file name; waits for the saving thread.</summary>
-    Private Shared Function SaveAs(ByVal b As Boxes, ByVal name As String) As String
+    Friend Shared Function SaveAs(ByVal b As Boxes, ByVal name As String) As String
         Dim n As Integer = b.Texts.Count
         Main.dlgSaveFile.FileName = Scratch(name)
         Main.mnuSaveDataToFile.PerformClick()
