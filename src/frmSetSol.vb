@@ -727,7 +727,7 @@ L1:
         ' values. IsNewSolution makes closing offer to save it.
         Try
             str = ""
-            str = InputBox("请输入方案名称", "新建方案", "新方案" & Today).Trim
+            str = InputBox("请输入方案名称", "新建方案", "新方案" & Today.ToString("yyyy-MM-dd")).Trim
             If str = "" Then
                 MsgBox("方案名称不能为空,请重新输入!", MsgBoxStyle.Critical, "名称错误")
                 Exit Sub

@@ -8,34 +8,36 @@ Public Class JobsSolutionTests
 
     <Fact>
     Public Sub EditorMakesSavesAppliesAndDeletesASolution()
-        Using k As New Kept("Sys.set", "Solutions/T1.Sol"), b As New Boxes With {.Typed = "T1"}
+        ' 新建 proposes a name with the date, which the input box's answer takes.
+        Dim name As String = "新方案" & Today.ToString("yyyy-MM-dd")
+        Using k As New Kept("Sys.set", "Solutions/" & name & ".Sol"), b As New Boxes
             Main()
             Dim ed As frmSetSol = Forms.frmSetSol
             ed.Show()
             ed.BtnNewSolution.PerformClick()
-            Assert.Equal("T1", ed.cmbSolution.Text)
+            Assert.Equal(name, ed.cmbSolution.Text)
             ed.txtCOExpression.Text = "N*2.5"
             ed.btnSave.PerformClick()
             Assert.Contains("方案保存: 方案保存成功！", b.Texts)
             Dim saved As stSysSolution = Nothing
-            Assert.True(stSysSolution.LoadSolution(saved, Nothing, Sol("T1")))
+            Assert.True(stSysSolution.LoadSolution(saved, Nothing, Sol(name)))
             Assert.Equal("N*2.5", saved.CutOffExpression)
 
             ' Closing asks whether to apply the solution; Yes makes it current in the main window.
             b.Answer = DialogResult.Yes
             ed.Close()
             Assert.Contains("方案应用: 是否应用当前方案？", b.Texts)
-            Assert.Equal("T1", New clsSettings().ApplicationSettings.SolutionName)
-            Assert.EndsWith("<T1>", Main.Text)
+            Assert.Equal(name, New clsSettings().ApplicationSettings.SolutionName)
+            Assert.EndsWith("<" & name & ">", Main.Text)
             Assert.Equal("N*2.5", CurrentSolution.CutOffExpression)
-            Assert.Contains(Main.mnuLoadSetting.DropDownItems.Cast(Of ToolStripMenuItem), Function(i) i.Text = "T1" AndAlso i.Checked)
+            Assert.Contains(Main.mnuLoadSetting.DropDownItems.Cast(Of ToolStripMenuItem), Function(i) i.Text = name AndAlso i.Checked)
 
             ed = Forms.frmSetSol
             ed.Show()
-            Assert.Equal("T1", ed.cmbSolution.Text)
+            Assert.Equal(name, ed.cmbSolution.Text)
             ed.BtnDelSolution.PerformClick()
-            Assert.Contains("方案删除: 确实要删除方案[T1]？", b.Texts)
-            Assert.False(File.Exists(Sol("T1")))
+            Assert.Contains("方案删除: 确实要删除方案[" & name & "]？", b.Texts)
+            Assert.False(File.Exists(Sol(name)))
             Assert.Equal({"Default"}, ed.cmbSolution.Items.Cast(Of String))
             ed.Close()
             Assert.EndsWith("<Default>", Main.Text)
