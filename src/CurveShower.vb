@@ -356,7 +356,7 @@ Public Class CurveShower
                     bmpBG.Save(Fn, Imaging.ImageFormat.Bmp)
                 Case "PNG"
                     bmpBG.Save(Fn, Imaging.ImageFormat.Png)
-                Case "TIF"
+                Case "TIF", "TIFF"
                     bmpBG.Save(Fn, Imaging.ImageFormat.Tiff)
                 Case "GIF"
                     bmpBG.Save(Fn, Imaging.ImageFormat.Gif)

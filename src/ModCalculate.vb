@@ -496,6 +496,7 @@ LocalERR:
         R2 = 0
         SSE = 0
         CalInfo = ""
+        OtherMemo = ""
 
         Select Case CurrentSolution.DataFitting
             Case enuCalMethod.M_None

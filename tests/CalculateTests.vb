@@ -77,6 +77,17 @@ Public Class CalculateTests
     End Sub
 
     <Fact>
+    Public Sub SCOAfterA4PLOverflowHasNoOverflowNote()
+        ' Wells at concentration 0 read below the curve's floor, so 4PL lists them.
+        Using b As New Boxes
+            Run(enuCalMethod.M_4PL_A, {10, 25, 50, 75, 100}, Function(c) If(c = 0, 0.01, 0.05 + 2 / (1 + Math.Exp(-0.06 * (c - 40)))), 0, 90)
+        End Using
+        Assert.Contains("溢出", CalInfo)
+        Run(enuCalMethod.M_S_CO, {}, Function(x) x, 0.2, 2)
+        Assert.DoesNotContain("溢出", CalInfo)
+    End Sub
+
+    <Fact>
     Public Sub LinearPlain()
         Check(enuCalMethod.M_Linear, {0, 10, 20, 50, 100}, Function(c) 0.1 + 0.02 * c)
         Assert.Equal("Y=0.02X+0.1", GongShi)
