@@ -333,6 +333,7 @@ Public Class clsBioRad
             strCmdList.Add("AQ")
             MStatus = enuMStatus.Waiting
             Call ExecuteCmdList()
+            Return MStatus
         Catch ex As Exception
             MsgBox("命令发送失败！", MsgBoxStyle.Critical, "联机错误")
             Exit Function

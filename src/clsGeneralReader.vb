@@ -119,7 +119,7 @@ Public Class clsGeneralReader
         Else
             Me.MStatus = enuMStatus.Ready
         End If
-
+        Return Me.MStatus
     End Function
     Public Overridable Function DisConnectReader() As enuMStatus
         If Me.IsOpen Then

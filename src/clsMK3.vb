@@ -254,6 +254,7 @@ Public Class clsMK3
       strCmdList.Add("R")
       MStatus = enuMStatus.Waiting
       ExecuteCmdList()
+      Return MStatus
     Catch ex As Exception
       MsgBox("命令发送失败！", MsgBoxStyle.Critical, "联机错误")
     End Try

@@ -54,7 +54,8 @@ Public Class ReaderTests
         Dim ev As Reflection.EventInfo = r.GetType().GetEvent("MeasureFinished")
         ev.AddEventHandler(r, [Delegate].CreateDelegate(ev.EventHandlerType, Me, "OnFinished"))
         r.ResetPort()
-        r.ConnectReader()
+        Dim status As Integer = r.ConnectReader()
+        Assert.Equal(CInt(r.MStatus), status)
         Return r
     End Function
 
