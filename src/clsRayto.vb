@@ -78,7 +78,7 @@ Public Class clsRayto
             ' is skipped and keeps what ClearResultData left.
             sPos = FindPos(strRsData, itemp, ePos + 1)
             If sPos < 1 Then
-              sPos = FindPos(strRsData, itemp, 0)
+              sPos = FindPos(strRsData, itemp, 1)
               If sPos < 1 Then GoTo L0
             End If
             ' The label's closing comma counts as the first of the seven, so the value read is the

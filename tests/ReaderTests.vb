@@ -145,6 +145,20 @@ Public Class ReaderTests
         End Using
     End Sub
 
+    ''' <summary>A Rayto reply listing the wells column by column: a label before the last value read is found too.</summary>
+    <Fact>
+    Public Sub RaytoWellsInColumnOrder()
+        Dim r As New clsRayto
+        For c As Integer = 0 To 11
+            For i As Integer = 0 To 7
+                r.strRsData &= (c * 8 + i + 1) & "," & Chr(65 + i) & (c + 1) & ",S001,450,630,1,0,N," & Plate1(i, c).ToString(If(Plate1(i, c) < 0, "0.00", "0.000")) & vbCrLf
+            Next
+        Next
+        r.strRsData &= "TRANSFER FINISH" & vbCrLf
+        Assert.True(r.AnalysisData())
+        AssertPlate(Function(i, j) Plate1(i, j))
+    End Sub
+
     <Theory>
     <InlineData("Labsystem MK3", "当前时刻：", "序 列 号：" & vbCrLf & "Serial no. 3550-0001")>
     <InlineData("BioRad 550/680", "设备ID：" & vbCrLf & "BIO-RAD 550", "序列号：" & vbCrLf & "550-0012345")>
