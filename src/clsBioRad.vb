@@ -71,6 +71,8 @@ Public Class clsBioRad
     Private Sub AnalysisData()
         Try
             If strRsData.Length = 0 Then Exit Sub
+            ' A reply can come in chunks: it is parsed once its status (ERE and four digits) is in.
+            If Not strRsData Like "*ERE ####*" Then Exit Sub
             If CmdIndex >= strCmdList.Count OrElse CmdIndex < 0 Then Exit Sub
             Dim curCmd As String = strCmdList(CmdIndex)
             Dim Words() As String = curCmd.Split(Chr(32))

@@ -80,11 +80,13 @@ Public Class ReaderTests
         Next
     End Sub
 
+    ''' <summary>BioRad also with each reply in two chunks, the first ending inside its status.</summary>
     <Theory>
-    <InlineData("Labsystem MK3")>
-    <InlineData("BioRad 550/680")>
-    Public Sub ConnectMeasureDisconnect(ByVal model As String)
-        Using device As New Reader.ReaderDevice(model, {Plate1, Plate2})
+    <InlineData("Labsystem MK3", 0)>
+    <InlineData("BioRad 550/680", 0)>
+    <InlineData("BioRad 550/680", 6)>
+    Public Sub ConnectMeasureDisconnect(ByVal model As String, ByVal firstChunk As Integer)
+        Using device As New Reader.ReaderDevice(model, {Plate1, Plate2}) With {.FirstChunk = firstChunk}, b As New Boxes
             Dim r As Object = Connect(device)
             Using Pumped(r)
                 Assert.True(WaitFor(Function() r.MStatus = 2), "connected")
@@ -93,6 +95,7 @@ Public Class ReaderTests
                 AssertPlate(Function(i, j) Plate1(i, j))
                 r.DisConnectReader()
                 Assert.True(WaitFor(Function() r.MStatus = 0 AndAlso Not r.IsOpen), "disconnected")
+                Assert.Empty(b.Texts)
             End Using
         End Using
     End Sub

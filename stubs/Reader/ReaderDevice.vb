@@ -23,6 +23,8 @@ Public Class ReaderDevice
     Private ReadOnly Worker As Thread
     Private Stopping As Boolean
     Private Reads As Integer
+    ''' <summary>When set, each reply goes out in two chunks, the first this many bytes long.</summary>
+    Public FirstChunk As Integer
     Private Received As String = ""
 
     Public Sub New(ByVal modelName As String, ByVal platesRead()(,) As Double, Optional ByVal linkPath As String = Nothing)
@@ -241,6 +243,11 @@ Public Class ReaderDevice
 
     Private Sub Send(ByVal text As String)
         Dim b() As Byte = Encoding.ASCII.GetBytes(text)
+        If FirstChunk > 0 AndAlso b.Length > FirstChunk Then
+            write(Master, b, New IntPtr(FirstChunk))
+            Thread.Sleep(300)
+            b = b.Skip(FirstChunk).ToArray()
+        End If
         write(Master, b, New IntPtr(b.Length))
     End Sub
 
