@@ -277,6 +277,7 @@ Public Class clsBioRad
     ' 定时器
     Private ticker As Threading.Timer
     Private Sub ClearCmdList()
+        If ticker IsNot Nothing Then ticker.Dispose()
         CmdIndex = 0
         strCmdList.Clear()
     End Sub

@@ -197,6 +197,7 @@ Public Class clsMK3
     ExecuteCmdList()
   End Sub
   Private Sub ClearCmdList()
+    If ticker IsNot Nothing Then ticker.Dispose()
     CmdIndex = 0
     strCmdList.Clear()
   End Sub

@@ -100,6 +100,29 @@ Public Class ReaderTests
         End Using
     End Sub
 
+    ''' <summary>Cancelling a timed read in the wait between its reads also ends the wait.</summary>
+    <Theory>
+    <InlineData("Labsystem MK3")>
+    <InlineData("BioRad 550/680")>
+    Public Sub CancelTimedReadDuringTheWait(ByVal model As String)
+        CurrentSolution.MeasureMod = enuMeasureMod.CD
+        CurrentSolution.MeasureSpanTime = 2
+        Using device As New Reader.ReaderDevice(model, {Plate1, Plate2}), b As New Boxes With {.Answer = DialogResult.Yes}
+            Dim r As Object = Connect(device)
+            Using Pumped(r)
+                Assert.True(WaitFor(Function() r.MStatus = 2), "connected")
+                r.MeasurePlate()
+                Assert.True(WaitFor(Function() OrigenData(0, 0, 0) = Plate1(0, 0)), "first read")
+                Dim waitEnds As Date = Now.AddSeconds(2.5)
+                Thread.Sleep(300)
+                r.DisConnectReader()
+                Assert.True(WaitFor(Function() r.MStatus = 0 AndAlso Not r.IsOpen), "disconnected")
+                WaitFor(Function() Now > waitEnds)
+                Assert.Equal({"联机错误: 当前任务正在执行中，是否取消当前任务？"}, b.Texts)
+            End Using
+        End Using
+    End Sub
+
     ''' <summary>Dual reads take the second filter from the first, timed reads the first read from the later.</summary>
     <Theory>
     <InlineData("Labsystem MK3", 1)>
