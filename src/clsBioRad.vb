@@ -52,6 +52,7 @@ Public Class clsBioRad
             End With
             oSettings = Nothing
             Me.MStatus = enuMStatus.DisConnect
+            Return True
         Catch ex As Exception
             ' Any failure loading settings falls back to COM1, 9600 baud, 8 data bits, one stop
             ' bit, DTR on.
@@ -512,7 +513,7 @@ ErrExit:
         If BytesToRead > 0 Then
             Try
                 Dim Buffer(BytesToRead - 1) As Char
-                Read(Buffer, 0, BytesToRead)
+                Read(Buffer, 0, Buffer.Length)
                 strRsData &= New String(Buffer)
                 Call AnalysisData()
             Catch ex As Exception

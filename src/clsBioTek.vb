@@ -91,6 +91,8 @@ Public Class clsBioTek
                         i += 1
                     End If
                 End While
+                ' Fewer than eight rows: the rest of the reply is still to come.
+                If i <= 7 Then Return False
                 If i > 7 Then RaiseEvents(enuMEvents.UpdataProcess, 100)
                 MReader.Close()
 

@@ -81,7 +81,7 @@ Public Class clsHumaReader
                         ' 'A' (65) maps to row 0. IgnoreCase lets lowercase labels match, but they
                         ' map past row 7 and are skipped.
                         RowNum = Asc(strTemp(0)) - 65
-                        ColNum = CInt(Right(strTemp, 2)) - 1
+                        ColNum = Val(Right(strTemp, 2)) - 1
                         If RowNum < 0 Then Continue For
                         If ColNum < 0 Then Continue For
                         If RowNum > 7 Then Continue For

@@ -8,7 +8,7 @@ Public Class clsMK3
     Inherits System.IO.Ports.SerialPort
 
   Private Const DataLenTobeReceived = 577
-  Dim strRsData As String
+  Dim strRsData As String = ""
   Public strReaderInfo As String
   Public Enum enuMStatus As Integer
     DisConnect
@@ -47,6 +47,7 @@ Public Class clsMK3
       End With
       st = Nothing
       MStatus = enuMStatus.DisConnect
+      Return True
     Catch ex As Exception
       ' Fallback settings are used when the stored settings cannot be read or applied.
       Me.PortName = "COM1"
