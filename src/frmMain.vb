@@ -18,6 +18,7 @@ Public Class frmMain
     ''' the history.
     ''' </summary>
     Private Sub DataIO_SaveFinished(ByVal Fn As String, ByVal Results As Boolean)
+        If InvokeRequired Then BeginInvoke(New Action(Of String, Boolean)(AddressOf DataIO_SaveFinished), Fn, Results) : Return
         If Results Then
             RefreshMainFormText()
             MsgBox("数据已保存到：" & vbCrLf & Fn, MsgBoxStyle.Information, "保存成功")
@@ -99,6 +100,7 @@ Public Class frmMain
                 MsgBox("数据已载入！", MsgBoxStyle.Information, "数据载入")
             End If
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "数据载入错误")
         End Try
     End Sub
 
@@ -163,9 +165,9 @@ Public Class frmMain
     End Sub
 
     Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ' The reader event handlers set label and progress-bar properties directly, without
-        ' Invoke. With this check off, WinForms does not throw when those events arrive off the UI
-        ' thread.
+        ' The reader and save event handlers, raised on the port's and the save's threads, pass
+        ' themselves to the UI thread with BeginInvoke. With this check off, WinForms does not
+        ' throw for other control access off the UI thread.
         CheckForIllegalCrossThreadCalls = False
         ' The history is loaded before LoadSolution sets DataPathDefaults, so relative entries
         ' here resolve against whatever value DataPathDefaults holds at that moment.
@@ -288,7 +290,7 @@ Public Class frmMain
             Dim iMax As Integer
             iCount = Me.mnuRecentData.DropDownItems.Count
             If iCount > 10 Then
-                For iMax = iCount - 1 To 10
+                For iMax = iCount - 1 To 10 Step -1
                     Me.mnuRecentData.DropDownItems.RemoveAt(iMax)
                 Next
                 iCount = Me.mnuRecentData.DropDownItems.Count
@@ -494,7 +496,7 @@ Public Class frmMain
 
                     '载入数据配置
                     OutputSettings = stSys.OutputSettings
-                    If InStr(OutputSettings.DefaultPath, ":/", CompareMethod.Binary) > 0 Then
+                    If InStr(OutputSettings.DefaultPath, ":", CompareMethod.Binary) > 0 Then
                         DataPathDefaults = OutputSettings.DefaultPath & "\"
                     Else
                         DataPathDefaults = Application.StartupPath & OutputSettings.DefaultPath & "\"
@@ -715,6 +717,7 @@ Public Class frmMain
     End Sub
 
     Private Sub ReaderMeasureFinished()
+        If InvokeRequired Then BeginInvoke(New MethodInvoker(AddressOf ReaderMeasureFinished)) : Return
         Dim i As Integer
         Dim j As Integer
         Dim filestr As String
@@ -741,6 +744,7 @@ Public Class frmMain
             End If
         Catch ex As Exception
             MsgBox("滤光片配置文件丢失!", MsgBoxStyle.Critical, "配置读取错误")
+            fltds = "F1(405);F2(450);F3(492);F4(630);F5;F6;F7;F8".Split(";")
         End Try
 
         Select Case CurrentSolution.MeasureMod
@@ -786,6 +790,7 @@ Public Class frmMain
     ''' All readers report through the MK3Status codes. Other values leave the label unchanged.
     ''' </summary>
     Private Sub ReaderStatusChanged(ByVal MStatus As Integer)
+        If InvokeRequired Then BeginInvoke(New Action(Of Integer)(AddressOf ReaderStatusChanged), MStatus) : Return
         Select Case MStatus
             Case MK3Status.eNoError 'NoError
 
@@ -809,6 +814,7 @@ Public Class frmMain
     End Sub
 
     Private Sub ReaderUpdataProcess(ByVal Percent As Integer)
+        If InvokeRequired Then BeginInvoke(New Action(Of Integer)(AddressOf ReaderUpdataProcess), Percent) : Return
         ' The progress bar keeps its default range of 0 to 100, so Percent must stay inside that
         ' range.
         Me.ProgressBar.Value = Percent

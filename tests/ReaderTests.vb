@@ -181,6 +181,21 @@ Public Class ReaderTests
             Assert.False(f.myReader.IsOpen)
             f.mnuConnectReader.PerformClick()
             Assert.True(WaitFor(Function() f.lblTS.Text = "已联机"), "connected again")
+            ' A measurement, with a Filter.txt of one line; the handlers may not touch the window
+            ' from the port's thread.
+            Dim filters() As Byte = File.ReadAllBytes(FilterSettingsFileName)
+            Try
+                File.WriteAllText(FilterSettingsFileName, "滤光片信息" & vbCrLf)
+                Control.CheckForIllegalCrossThreadCalls = True
+                Using b As New Boxes
+                    f.mnuMeasure.PerformClick()
+                    Assert.True(WaitFor(Function() b.Texts.Contains("祝贺!: 测量完毕")), "measured")
+                End Using
+                Assert.Contains("单波长测量：F2(450)", f.txtCalInfo.Text)
+            Finally
+                Control.CheckForIllegalCrossThreadCalls = False
+                File.WriteAllBytes(FilterSettingsFileName, filters)
+            End Try
             Using b As New Boxes
                 f.Close()
                 Assert.True(WaitFor(Function() f.IsDisposed), "closed")
