@@ -265,7 +265,8 @@ Public Class clsSettings
     Public Function SaveSettings() As Boolean
         '保存软件配置到配置文件
         Try
-            If IsDataLoaded = False Then MsgBox("数据未加载！", MsgBoxStyle.Critical, "保存配置出错")
+            ' Settings that did not load are not written over the file.
+            If IsDataLoaded = False Then MsgBox("数据未加载！", MsgBoxStyle.Critical, "保存配置出错") : Return False
             FileOpen(1, SysMod.SysSettingsFileName, OpenMode.Binary)
             FilePut(1, ApplicationSettings, 1)    '写入应用配置
             FilePut(1, SpSettings)        '写入串口配置

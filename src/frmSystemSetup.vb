@@ -1,5 +1,8 @@
 Public Class frmSystemSetup
     Dim SystemSetSetup As New clsSettings
+    ' The saved port values, kept before the designer's and the reader's defaults in the data and
+    ' stop bits boxes reach SystemSetSetup through the boxes' handlers; Load shows these.
+    Dim SavedSp As clsSettings.stSpSettings = SystemSetSetup.SpSettings
     Dim ClsReaderList As New clsSupportReaderList
     Dim MyReaderList() As clsSupportReaderList.stReaderInfo
 
@@ -53,8 +56,8 @@ Public Class frmSystemSetup
                     .SpSettings.SpStopBits = cmbStopBits.GetItemText(cmbStopBits.SelectedItem)
                 Else
                     MsgBox("请选择停止位！", MsgBoxStyle.Critical, "端口设置错误")
-                    ' Index 0 is "0" in the designer's stop-bits list.
-                    cmbStopBits.SelectedIndex = 0
+                    ' Index 1 is "1" in the designer's stop-bits list.
+                    cmbStopBits.SelectedIndex = 1
                     cmbStopBits.Focus()
                     e.Cancel = True
                     Exit Sub
@@ -100,11 +103,15 @@ Public Class frmSystemSetup
             SystemSetSetup.ApplicationSettings.ReaderType = cmbReaderType.SelectedValue
 
             SystemSetSetup.SaveSettings()
+        Catch ex As InvalidCastException
+            ' A timeout or data length that is not a number keeps the form open and saves nothing.
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "参数错误")
+            e.Cancel = True
         Catch ex As Exception
             '出错表示没有设置，则填入默认值，应急之用
             With SystemSetSetup
-                ' Any exception above lands here. It saves fallback serial values and reader type,
-                ' while output settings keep whatever was assigned before the error. The form
+                ' Any other exception above lands here. It saves fallback serial values and reader
+                ' type, while output settings keep whatever was assigned before the error. The form
                 ' still closes.
                 .SpSettings.SpPortName = "COM1"
                 .SpSettings.SpBaudRate = 9600
@@ -179,8 +186,8 @@ Public Class frmSystemSetup
                     cmbDataRegEx.SelectedIndex = i
                 End If
             Next
-            With SystemSetSetup
-                InitalPortPar(.SpSettings.SpBaudRate, .SpSettings.SpDataBits, .SpSettings.SpStopBits, .SpSettings.SpDtrEnable, .SpSettings.SpRtsEnable, .SpSettings.SpReadTimeout)
+            With SavedSp
+                InitalPortPar(.SpBaudRate, .SpDataBits, .SpStopBits, .SpDtrEnable, .SpRtsEnable, .SpReadTimeout)
             End With
 
             '初始化读取滤光片配置

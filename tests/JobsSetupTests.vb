@@ -19,11 +19,19 @@ Public Class JobsSetupTests
             s.chkAutoOutput.Checked = True
             s.cmbTargetData.SelectedIndex = 2
             s.chkIncludeTblTittle.Checked = False
+            s.txtDefaultPath.Text = "C:\LabData"
+            s.cmbDataBits.SelectedIndex = 2
+            s.cmbStopBits.SelectedIndex = 3
             s.cmbBaudRate.SelectedIndex = -1
             s.Close()
             Assert.Contains("端口设置错误: 请选择波特率！", b.Texts)
             Assert.True(s.Visible)
             s.cmbBaudRate.SelectedIndex = 5
+            ' A data length that is not a number keeps the window open.
+            s.txtbyteLen.Text = "6OO"
+            s.Close()
+            Assert.True(s.Visible)
+            s.txtbyteLen.Text = "600"
             s.Close()
 
             ' The menu item opens the window on the saved settings, saves them again on closing,
@@ -35,6 +43,9 @@ Public Class JobsSetupTests
             Assert.Equal(4800, saved.SpSettings.SpBaudRate)
             Assert.Equal(clsSupportReaderList.DataRegExStrs(2), saved.SpSettings.DataRegExStr)
             Assert.Equal(600, saved.SpSettings.DataLen)
+            Assert.Equal(7, saved.SpSettings.SpDataBits)
+            Assert.Equal(2.0F, saved.SpSettings.SpStopBits)
+            Assert.Equal("C:\LabData\", DataPathDefaults)
             Assert.True(saved.OutputSettings.IsAutoOutput)
             Assert.Equal(2, CInt(saved.OutputSettings.TargetData))
             Assert.False(saved.OutputSettings.IsIncludeTblTittle)
@@ -42,6 +53,21 @@ Public Class JobsSetupTests
             Assert.Equal("318MC(试用)", Main.lblReaderType.Text)
             Assert.StartsWith(port & ",4800,", Main.lblInf.Text)
             Assert.True(OutputSettings.IsAutoOutput)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SystemSetupLeavesASettingsFileThatDidNotLoadAsItIs()
+        Using k As New Kept("Sys.set"), b As New Boxes
+            Dim bad() As Byte = File.ReadAllBytes(Beside("Sys.set"))
+            bad(2) = 4 ' Version, after the type characters ST
+            File.WriteAllBytes(Beside("Sys.set"), bad)
+            Dim s As frmSystemSetup = Forms.frmSystemSetup
+            s.Show()
+            s.cmbPortSelector.SelectedIndex = 0
+            s.Close()
+            Assert.Contains("请载入正确的配置文件: 配置文件类型不符或版本过低！", b.Texts)
+            Assert.Equal(bad, File.ReadAllBytes(Beside("Sys.set")))
         End Using
     End Sub
 
