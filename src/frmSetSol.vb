@@ -11,6 +11,7 @@ Public Class frmSetSol
     Private tmpStdList() As stStd           '标准曲线表格
     Private IsNewSolution As Boolean        '标定该方案是否为新建的
     Private qryApplySolution As Boolean     '标示是否询问了是否应用
+    Private ShownSolution As String         'The solution whose values the controls hold
 
     '检查样品列表格式是否正确
     Public Function CheckSampleList(ByVal str As String) As Boolean
@@ -98,15 +99,15 @@ L1:
         Else
             '字符检查
             NewLstChar = ""
-            ' '*', '+' and '/' may not start or end the expression. A leading '-' is allowed and
-            ' is skipped by starting at index 1.
-            If InStr("*+/", str(0)) OrElse InStr("*+/", str(str.Length - 1)) Then
+            ' '*', '+' and '/' may not start the expression, and no operator may end it. A leading
+            ' '-' is allowed and is skipped by starting at index 1.
+            If InStr("*+/", str(0)) OrElse InStr(ArithmeticOperators, str(str.Length - 1)) Then
                 Return False
             End If
             If str(0) = "-" Then i = 1 Else i = 0
             For i = i To str.Length - 1
-                ' Two operators in a row fail. The operand before each operator must pass
-                ' IsNumeric, so "1..2+1" fails.
+                ' Two operators in a row fail. The operand before each operator, and the last one,
+                ' must pass IsNumeric, so "1..2+1" and "1+1..2" fail.
                 If InStr(ArithmeticOperators, str(i)) Then
                     If InStr(ArithmeticOperators, str(i + 1)) Then
                         Return False
@@ -130,7 +131,7 @@ L1:
                     Return False
                 End If
             Next
-            Return True
+            Return NewLstChar.Length > 0 AndAlso IsNumeric(NewLstChar)
 
         End If
 
@@ -141,8 +142,8 @@ L1:
     '检查界面参数并写入方案
     Public Function VolidateSolution() As Boolean
         ' Checks the controls in screen order, focuses the first invalid one and returns False.
-        ' Only when every check passes are all fields copied into tmpSol. Any exception returns
-        ' False without a message. CheckSolutionChange, SaveSolution and the well-layout dialog
+        ' Only when every check passes are all fields copied into tmpSol. Any exception shows its
+        ' message and returns False. CheckSolutionChange, SaveSolution and the well-layout dialog
         ' all read tmpSol.
         Dim DataFitting As Integer
         Try
@@ -471,6 +472,7 @@ L1:
 
 
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "参数无效")
             Return False
         End Try
         Return True
@@ -533,8 +535,10 @@ L1:
     Private Sub txtABSList_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtABSList.TextChanged
         ' Setting Text raises TextChanged again; the second pass finds the text already
         ' upper-cased and trimmed and sets the same value. Upper case is needed because
-        ' CheckSampleList accepts only 'A' to 'H'.
+        ' CheckSampleList accepts only 'A' to 'H'. The caret is put back where the user typed.
+        Dim p As Integer = txtABSList.SelectionStart
         txtABSList.Text = txtABSList.Text.ToUpper.Trim
+        txtABSList.SelectionStart = p
         ' A non-empty list only enables the operator. The limit box is enabled when an operator
         ' other than index 0 is chosen.
         If txtABSList.Text = "" Then
@@ -555,7 +559,9 @@ L1:
     End Sub
 
     Private Sub txtPCList_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtPCList.TextChanged
+        Dim p As Integer = txtPCList.SelectionStart
         txtPCList.Text = txtPCList.Text.ToUpper.Trim
+        txtPCList.SelectionStart = p
         If txtPCList.Text = "" Then
             cmbPCOperator.Enabled = False
             txtPCLtdValue.Enabled = False
@@ -573,7 +579,9 @@ L1:
     End Sub
 
     Private Sub txtNCList_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtNCList.TextChanged
+        Dim p As Integer = txtNCList.SelectionStart
         txtNCList.Text = txtNCList.Text.ToUpper.Trim
+        txtNCList.SelectionStart = p
         If txtNCList.Text = "" Then
             cmbNCOperator.Enabled = False
             txtNCLtdValue.Enabled = False
@@ -609,6 +617,7 @@ L1:
                             qryApplySolution = True
                         Case MsgBoxResult.Cancel
                             e.Cancel = True
+                            Exit Sub
                         Case Else
                             Exit Sub
                     End Select
@@ -697,7 +706,7 @@ L1:
                 Next
             End With
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "方案读取错误")
         End Try
     End Sub
 
@@ -778,17 +787,18 @@ L1:
         Dim sn As String
         Dim fs As FileInfo
 
-        bl = CheckSolutionChange()
+        ' The controls still hold the solution selected before, ShownSolution: they are validated
+        ' into tmpSol to be compared, and saved under that name.
+        bl = ShownSolution <> "" AndAlso VolidateSolution() AndAlso CheckSolutionChange()
         If bl Then
             '如果已更改则问是否要保存
             rt = MsgBox("是否保存当前方案设置？", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "方案已更改")
             If rt = MsgBoxResult.Yes Then
-                If VolidateSolution() Then
-                    SaveSolution(tmpSol, SolutionPathDefaults & cmbSolution.GetItemText(cmbSolution.SelectedItem) & ".Sol")
-                End If
+                SaveSolution(tmpSol, SolutionPathDefaults & ShownSolution & ".Sol")
             End If
         End If
         sn = cmbSolution.GetItemText(cmbSolution.SelectedItem)
+        ShownSolution = sn
         fs = New FileInfo(SolutionPathDefaults & sn & ".Sol")
         If fs.Exists Then
             ' Only an existing file is loaded. For a name with no file, such as a just-created
@@ -889,7 +899,7 @@ L1:
         If tmpSol.DataFitting <> tmpSol_Backup.DataFitting OrElse tmpSol.LogFormat <> tmpSol_Backup.LogFormat Then
             Return True
         End If
-        If tmpSol.WithB_B0 <> tmpSol_Backup.WithB_B0 Then
+        If tmpSol.WithB_B0 <> tmpSol_Backup.WithB_B0 OrElse tmpSol.IsAutoDeductBlank <> tmpSol_Backup.IsAutoDeductBlank Then
             Return True
         End If
 

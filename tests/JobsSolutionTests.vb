@@ -59,6 +59,7 @@ Public Class JobsSolutionTests
             Tuple.Create(Of Action, String)(Sub() ed.txtCVList.Text = "A0", "变异系数列表格式有误!"),
             Tuple.Create(Of Action, String)(Sub() ed.cmbPositiveOperator.SelectedIndex = -1, "请选择阳性标本的判断条件!"),
             Tuple.Create(Of Action, String)(Sub() ed.txtCOExpression.Text = "N**2", "请设置CO值表达式!"),
+            Tuple.Create(Of Action, String)(Sub() ed.txtCOExpression.Text = "N*2.1.5", "请设置CO值表达式!"),
             Tuple.Create(Of Action, String)(Sub() ed.txtPCExpression.Text = "C+", "请设置阳性判断表达式!"),
             Tuple.Create(Of Action, String)(Sub() ed.txtNCExpression.Text = "", "请设置阴性判断表达式!"),
             Tuple.Create(Of Action, String)(Sub() ed.txtStdList.Text = "0:A1|5B1", "标准品前必须输入其标准浓度"),
@@ -75,6 +76,29 @@ Public Class JobsSolutionTests
                 ed.cmbSolution.SelectedIndex = -1
                 ed.cmbSolution.SelectedIndex = 0
             Next
+            ed.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub EditorOffersToSaveAnEditIntoItsOwnSolutionWhenAnotherIsChosen()
+        Using k As New Kept("Sys.set", "Solutions/Default.Sol", "Solutions/T2.Sol"), b As New Boxes With {.Answer = DialogResult.Yes}
+            File.Copy(Sol("Default"), Sol("T2"), True)
+            Dim t2() As Byte = File.ReadAllBytes(Sol("T2"))
+            Main()
+            Dim ed As frmSetSol = Forms.frmSetSol
+            ed.Show()
+            ' Only the automatic blank deduction is changed, and not saved before T2 is chosen.
+            Dim auto As Boolean = Not ed.chkAutoABS.Checked
+            ed.chkAutoABS.Checked = auto
+            ed.cmbSolution.SelectedItem = "T2"
+            Assert.Contains("方案已更改: 是否保存当前方案设置？", b.Texts)
+            Dim saved As stSysSolution = Nothing
+            Assert.True(stSysSolution.LoadSolution(saved, Nothing, Sol("Default")))
+            Assert.Equal(auto, saved.IsAutoDeductBlank)
+            Assert.Equal(t2, File.ReadAllBytes(Sol("T2")))
+            Assert.Equal(Not auto, ed.chkAutoABS.Checked)
+            b.Answer = DialogResult.No
             ed.Close()
         End Using
     End Sub
