@@ -1,7 +1,8 @@
 Public Class frmSystemSetup
     Dim SystemSetSetup As New clsSettings
     ' The saved port values, kept before the designer's and the reader's defaults in the data and
-    ' stop bits boxes reach SystemSetSetup through the boxes' handlers; Load shows these.
+    ' stop bits boxes reach SystemSetSetup through the boxes' handlers; Load shows these, and
+    ' closing renews them.
     Dim SavedSp As clsSettings.stSpSettings = SystemSetSetup.SpSettings
     Dim ClsReaderList As New clsSupportReaderList
     Dim MyReaderList() As clsSupportReaderList.stReaderInfo
@@ -126,6 +127,8 @@ Public Class frmSystemSetup
             SystemSetSetup.ApplicationSettings.ReaderType = "通用型"
             SystemSetSetup.SaveSettings()
         End Try
+        ' The window is shown again from the same instance, so the next Load shows these.
+        SavedSp = SystemSetSetup.SpSettings
     End Sub
 
     Private Sub frmSystemSetup_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load

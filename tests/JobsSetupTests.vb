@@ -53,6 +53,12 @@ Public Class JobsSetupTests
             Assert.Equal("318MC(试用)", Main.lblReaderType.Text)
             Assert.StartsWith(port & ",4800,", Main.lblInf.Text)
             Assert.True(OutputSettings.IsAutoOutput)
+
+            ' Shown again, the same window shows the data bits chosen in it last time.
+            Main.BeginInvoke(Sub() Forms.frmSystemSetup.cmbDataBits.SelectedIndex = 1)
+            Main.mnuSystemSetup.PerformClick()
+            Main.mnuSystemSetup.PerformClick()
+            Assert.Equal(6, New clsSettings().SpSettings.SpDataBits)
         End Using
     End Sub
 
