@@ -665,10 +665,11 @@ L1:
 
             Try
                 ' The filter names are on the second line of the file, separated by ';'; the first
-                ' line is skipped.
+                ' line is skipped. A file without the second line counts as missing.
                 Using sr As New StreamReader(FilterSettingsFileName)
                     sr.ReadLine()
                     s = sr.ReadLine
+                    If s Is Nothing Then Throw New EndOfStreamException()
                     sr.Close()
                 End Using
             Catch ex As Exception
