@@ -30,7 +30,11 @@ Err_:
         ' When unchecked, the command is only placed in txtCmd, to be sent with btnSendCmd.
         If ChkAutoExe.Checked = True Then
             txtInf.Text += "执行命令[" + txtCmd.Text + "]" + vbCrLf
-            MySp.Write(txtCmd.Text & vbCrLf)
+            Try
+                MySp.Write(txtCmd.Text & vbCrLf)
+            Catch Ex As Exception
+                MsgBox(Ex.Message)
+            End Try
         End If
     End Sub
     Private Sub GetSpInf()
@@ -52,7 +56,11 @@ Err_:
 
     Private Sub btnSendCmd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSendCmd.Click
         Me.txtInf.Text += "执行命令[" + txtCmd.Text + "]" + vbCrLf
-        MySp.Write(txtCmd.Text + vbCrLf)
+        Try
+            MySp.Write(txtCmd.Text + vbCrLf)
+        Catch Ex As Exception
+            MsgBox(Ex.Message)
+        End Try
 
     End Sub
 
@@ -72,7 +80,7 @@ Err_:
     End Sub
 
     Private Sub btnGetData_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGetData.Click
-        ReceiveSerialData()
+        txtInf.Text += ReceiveSerialData()
     End Sub
 
     ''' <summary>
@@ -185,13 +193,18 @@ Err_:
         If e.KeyCode = Keys.Enter Then
             ' The text is read as milliseconds and takes effect only on Enter. The box starts at
             ' "1" while the port starts at 1000 ms.
-            MySp.ReadTimeout = txtTimeOut.Text
-            GetSpInf()
+            Try
+                MySp.ReadTimeout = txtTimeOut.Text
+                GetSpInf()
+            Catch Ex As Exception
+                MsgBox(Ex.Message)
+            End Try
         End If
     End Sub
 
     Private Sub btnRefresh_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRefresh.Click
         MySp.Close()
+        GetSerialPortNames()
     End Sub
 
 End Class

@@ -200,17 +200,35 @@ Public Class ReaderTests
             Assert.Contains(b.Texts, Function(t) t.EndsWith("密码不正确！"))
             f.Show()
         End Using
-        Using device As New Reader.ReaderDevice("Labsystem MK3", {Plate1}), pump As New Reader.Pump(AddressOf Reader.Pump.FormPorts)
+        Using device As New Reader.ReaderDevice("Labsystem MK3", {Plate1})
             f.LstComPorts.Items.Add(device.PortPath)
             f.LstComPorts.SelectedIndex = f.LstComPorts.Items.Count - 1
             Assert.True(f.MySp.IsOpen)
             f.ChkAutoExe.Checked = True
-            f.BtnStart.PerformClick()
-            Assert.True(WaitFor(Function() f.txtInf.Text.Contains("OK")), "R answered")
-            f.BtnReturnSN.PerformClick()
-            Assert.True(WaitFor(Function() f.txtInf.Text.Contains("Serial no. 3550-0001")), "N answered")
-            Assert.StartsWith("执行命令[R]", f.txtInf.Text)
-            f.Close()
+            Using pump As New Reader.Pump(AddressOf Reader.Pump.FormPorts)
+                f.BtnStart.PerformClick()
+                Assert.True(WaitFor(Function() f.txtInf.Text.Contains("OK")), "R answered")
+                f.BtnReturnSN.PerformClick()
+                Assert.True(WaitFor(Function() f.txtInf.Text.Contains("Serial no. 3550-0001")), "N answered")
+                Assert.StartsWith("执行命令[R]", f.txtInf.Text)
+            End Using
+            ' With no DataReceived, 取数据 shows the reply waiting in the port.
+            f.BtnReturnVersion.PerformClick()
+            Assert.True(WaitFor(Function() f.MySp.BytesToRead > 0), "V answered")
+            f.btnGetData.PerformClick()
+            Assert.Contains("firmware 1.00", f.txtInf.Text)
+            ' 刷新 lists the ports again; a send with no port open and a timeout that is no number are refused in a box.
+            Using b As New Boxes
+                f.btnRefresh.PerformClick()
+                Assert.DoesNotContain(device.PortPath, f.LstComPorts.Items.Cast(Of String))
+                f.LstComPorts.Items.Add("COM9")
+                f.LstComPorts.SelectedIndex = f.LstComPorts.Items.Count - 1
+                f.btnSendCmd.PerformClick()
+                f.txtTimeOut.Text = "1s"
+                Raise(f.txtTimeOut, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+                Assert.Equal(1000, f.MySp.ReadTimeout)
+                f.Close()
+            End Using
             m.Dispose()
         End Using
     End Sub
