@@ -3,7 +3,7 @@ Imports System.Text
 Imports System.Text.RegularExpressions
 
 Public Class frmTestReader
-    Private strRsData As String
+    Private strRsData As String = ""
     Private byteRsData(-1) As Byte
 #Region "串口设置"
 
@@ -19,7 +19,7 @@ Public Class frmTestReader
                         strRsData = strRsData & str
                         txtInfo.Text = txtInfo.Text & str & "数据接受[" & str.Length & "][" & Now & "]" & vbCrLf
                     Case 1
-                        str = Nothing
+                        str = ""
                         Dim teststr As String
                         ' SerialPort.ReadLine strips the line ending, so lines read here are
                         ' joined without breaks.
@@ -49,10 +49,10 @@ Public Class frmTestReader
                     Case 3
                         Dim t(0) As Char
                         ReDim t(mySp.BytesToRead - 1)
-                        mySp.Read(t, 0, mySp.BytesToRead)
+                        mySp.Read(t, 0, t.Length)
                         m = byteRsData.Length
                         ReDim Preserve byteRsData(m + t.Length - 1)
-                        Array.Copy(t, 0, byteRsData, m, t.Length)
+                        Array.Copy(mySp.Encoding.GetBytes(t), 0, byteRsData, m, t.Length)
                         str = New String(t)
                         strRsData = strRsData & str
                         txtInfo.Text = txtInfo.Text & str & "数据接受[" & str.Length & "][" & Now & "]" & vbCrLf
@@ -144,6 +144,7 @@ Public Class frmTestReader
 
     Private Sub btnClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClear.Click
         txtInfo.Text = ""
+        strRsData = ""
         ReDim byteRsData(-1)
     End Sub
 

@@ -98,6 +98,22 @@ Public Class JobsSetupTests
             t.btnSaveData.PerformClick()
             Assert.Equal(File.ReadAllText(raw), File.ReadAllText(t.dlgSave.FileName))
             Assert.True(File.Exists(t.dlgSave.FileName & ".txt"))
+
+            ' Method 3 keeps what a reader sends; method 1 logs a line cut short as nothing received.
+            Dim plate(,) As Double = Reader.ReaderDevice.LoadPlate(Beside("plate1.txt"))
+            Using device As New Reader.ReaderDevice("BioTek", {plate}), pump As New Reader.Pump(AddressOf Reader.Pump.FormPorts)
+                t.cmbDataReceived.SelectedIndex = 3
+                t.cmbPortSelector.Items.Add(device.PortPath)
+                t.cmbPortSelector.SelectedIndex = t.cmbPortSelector.Items.Count - 1
+                WaitFor(Function() t.txtInfo.Text.Contains(",+1437" & vbCrLf & "数据接受"))
+                t.cmbDataRegEx.SelectedIndex = 2
+                t.btnAnalysis.PerformClick()
+                Assert.Equal(plate(7, 11), FinialData_OD(7, 11), 6)
+                t.cmbDataReceived.SelectedIndex = 1
+                device.GetType().GetMethod("Send", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(device, {"+0.123"})
+                WaitFor(Function() t.txtInfo.Text.Contains("数据接受[0]"))
+                Assert.Contains("数据接受[0]", t.txtInfo.Text)
+            End Using
             t.Close()
         End Using
     End Sub
