@@ -47,8 +47,8 @@ Public Class clsDataInputOutput
         Dim FileType As String = Microsoft.VisualBasic.Right(ParFileName, 3).ToUpper
         Select Case FileType
             Case "TXT"
+                Dim txtReader As StreamReader = Nothing
                 Try
-                    Dim txtReader As StreamReader
                     Dim i As Integer, j As Integer
                     Dim strline As String
                     '读数据
@@ -61,8 +61,7 @@ Public Class clsDataInputOutput
                     i = 0                                                   '指定 行索引为0 
                     Do While i <= 7                               '进行循环,开头不能有空行,否则下述索引会出错.
                         ' On an empty file ReadLine returns Nothing, Replace throws, and the catch
-                        ' returns False. With fewer than 8 valid rows, the rows not reached keep
-                        ' their earlier values.
+                        ' returns False.
                         strline = txtReader.ReadLine                            '每次读一行
                         '处理导入*.**的也为合法数据
                         strline = strline.Replace("*.***", "9.999")
@@ -86,7 +85,11 @@ Public Class clsDataInputOutput
                         End If
                     Loop
                     txtReader.Close()                                       '关闭文件
+                    ' Fewer than 8 plate rows is a bad file too: the rows not reached would keep
+                    ' the previous plate's values.
+                    If i <= 7 Then Throw New InvalidDataException(ParFileName)
                 Catch ex As Exception
+                    If txtReader IsNot Nothing Then txtReader.Close()
                     MsgBox("数据文件错误！请检查文件是否存在，以及文件格式是否正确！", MsgBoxStyle.Critical, "数据导入出错")
                     Return False
                 End Try

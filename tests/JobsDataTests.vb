@@ -138,4 +138,18 @@ Public Class JobsDataTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub TxtPlateWithTooFewRowsIsRefused()
+        Using k As New Kept("History.txt"), b As New Boxes
+            Dim full As String = PlateFile("full.txt"), cut As String = PlateFile("cut.txt", 0.5)
+            ' The header and rows A to G: row H is missing.
+            File.WriteAllLines(cut, File.ReadAllLines(cut).Take(8))
+            Main.dlgOpen.FileName = full
+            Main.mnuLoadDataFromFile.PerformClick()
+            Main.dlgOpen.FileName = cut
+            Main.mnuLoadDataFromFile.PerformClick()
+            Assert.Equal({"数据载入: 数据已载入！", "数据导入出错: 数据文件错误！请检查文件是否存在，以及文件格式是否正确！"}, b.Texts)
+        End Using
+    End Sub
+
 End Class
