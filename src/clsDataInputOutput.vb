@@ -95,9 +95,9 @@ Public Class clsDataInputOutput
                 End Try
 
             Case "XLS"
-
+                Dim xlApp As Excel.Application = Nothing
                 Try
-                    Dim xlApp As New Excel.Application
+                    xlApp = New Excel.Application
                     Dim mybooks As Excel.Workbook
                     Dim mysheets As Excel.Worksheet
                     Dim arrStrs(,) As Object, i As Integer, j As Integer, strline As String
@@ -190,6 +190,11 @@ Public Class clsDataInputOutput
                     mysheets = Nothing
                     System.GC.Collect()
                 Catch ex As Exception
+                    ' Excel is quit here too, or its hidden process would stay running.
+                    If xlApp IsNot Nothing Then
+                        xlApp.Quit()
+                        If Marshal.IsComObject(xlApp) Then Marshal.ReleaseComObject(xlApp)
+                    End If
                     MsgBox(ex.Message, MsgBoxStyle.Critical, "数据导入错误")
                     Return False
                 End Try
@@ -243,7 +248,8 @@ Public Class clsDataInputOutput
             Exit Sub
         End Try
 
-        Select Case pFileType
+        ' A preview is always shown in Excel, whatever file type was set.
+        Select Case If(IsPrintPreview, 1, pFileType)
             Case 0 '导出TXT格式
                 OutPutToTXT()
             Case Else '导出XLS格式
@@ -355,9 +361,10 @@ Public Class clsDataInputOutput
     ''' </summary>
     ''' <remarks></remarks>
     Private Sub OutPutToExcel()
+        Dim xlApp As Excel.Application = Nothing
         Try
 
-            Dim xlApp As New Excel.Application
+            xlApp = New Excel.Application
             Dim xlBook0, xlBook As Excel.Workbook
             Dim mysheets As Excel.Worksheet
             Dim arrModSetting(,) As Object
@@ -370,6 +377,8 @@ Public Class clsDataInputOutput
             If dfile.Exists = False Then
                 MsgBox("模板文件丢失，数据不能导出！" & vbCrLf & "请检查模板文件是否存在：" & vbCrLf & strModFileName, MsgBoxStyle.Critical, "Excel导出错误")
                 SaveResults = False
+                xlApp.Quit()
+                If Marshal.IsComObject(xlApp) Then Marshal.ReleaseComObject(xlApp)
                 Exit Sub
             End If
 
@@ -473,6 +482,11 @@ Public Class clsDataInputOutput
             End Try
 
         Catch ex As Exception
+            ' A step before the sheet was filled failed, so no preview is open either: Excel is quit.
+            If xlApp IsNot Nothing Then
+                xlApp.Quit()
+                If Marshal.IsComObject(xlApp) Then Marshal.ReleaseComObject(xlApp)
+            End If
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Excel导出错误")
             SaveResults = False
         End Try
