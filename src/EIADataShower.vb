@@ -153,6 +153,7 @@ Public Class EIADataShower
         Me.SelectedCell.ColIndex = 0
         Me.SelectedCell.CellData = 0
         PcOperator = 0
+        NcOperator = 0
         IsDataInitial = False
     End Sub
 
@@ -303,7 +304,9 @@ Public Class EIADataShower
         Next
 
         ' Data is drawn into the buffer, and this copies it to the screen immediately.
-        Me.CreateGraphics.DrawImage(bmpBG, 0, 0)
+        Using cg As Graphics = Me.CreateGraphics
+            cg.DrawImage(bmpBG, 0, 0)
+        End Using
     End Sub
 
     Private Sub DrawNormalCell(ByVal CU As stCellUnit)
@@ -406,15 +409,16 @@ L0:
         DrawNormalCell(Me.SelectedCell)
 
         '取得现在所选单元的位置
+        Dim LastCell As stCellUnit = Me.SelectedCell
         Try
             ' Integer division truncates toward zero, so a click on the header strip within one
             ' cell of the grid selects row or column 0.
             Me.SelectedCell.ColIndex = (e.X - LeftHeadWidth) \ CellWidth
             Me.SelectedCell.RowIndex = (e.Y - TopHeadHeight) \ CellHeight
-            ' If the index falls outside the array, the row and column already assigned are kept
-            ' and CellData keeps its old value.
+            ' If the index falls outside the array, the previous selection stays.
             Me.SelectedCell.CellData = EiaData(Me.SelectedCell.RowIndex, Me.SelectedCell.ColIndex)
         Catch ex As Exception
+            Me.SelectedCell = LastCell
         End Try
 
         '设置现在所选单元的状态
@@ -425,7 +429,9 @@ L0:
         RaiseEvent SelectCellChanged(e)
         DrawdoubleData(Me.SelectedCell)
         ' The buffer is copied to the screen at once rather than waiting for Paint.
-        Me.CreateGraphics.DrawImage(bmpBG, 0, 0)
+        Using cg As Graphics = Me.CreateGraphics
+            cg.DrawImage(bmpBG, 0, 0)
+        End Using
 #End Region
     End Sub
 
@@ -440,8 +446,10 @@ L0:
 
     Private Sub EIADataShower_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
 #Region "自定义函数"
-        ' A new buffer is created on every resize, so content not redrawn here is lost. Only the
-        ' header and background are repainted.
+        ' A new buffer is created on every resize, so the plate is drawn again: the values once
+        ' data is loaded or the roles in cell-setting mode, else the header and background.
+        If g IsNot Nothing Then g.Dispose()
+        If bmpBG IsNot Nothing Then bmpBG.Dispose()
         bmpBG = New Bitmap(Me.Width, Me.Height)       '新建一个与窗体等大的内存图  
         g = Graphics.FromImage(bmpBG)                 '定义画板大小为BackImage
         ' At the default 400×252 size, cells are (400-30)\12 = 30 wide and (252-20)\8 = 29 high.
@@ -449,7 +457,9 @@ L0:
         CellHeight = (Me.Height - TopHeadHeight) \ 8
         ' Resize also fires while InitializeComponent sets the size, so this guard skips drawing
         ' until construction has finished.
-        If IsComponentInitial = True Then DrawHeaderAndBackground()
+        If IsComponentInitial = True Then
+            If IsDataInitial OrElse IsCellSettingStaus Then DrawViewerWithData() Else DrawHeaderAndBackground()
+        End If
 #End Region
 
     End Sub

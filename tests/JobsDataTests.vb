@@ -52,6 +52,12 @@ Public Class JobsDataTests
             clickC3()
             Assert.Equal(FinialData_VL(2, 2).ToString, Main.txtCU.Text)
             Assert.NotEqual(FinialData_OD(2, 2), FinialData_VL(2, 2))
+            ' Resized, the grid draws the values again: well C6 shows text over its light gray.
+            grid.Width += 24
+            Dim bmp As Bitmap = grid.GetType().GetField("bmpBG", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(grid)
+            Dim w As Integer = (grid.Width - 30) \ 12, h As Integer = (grid.Height - 20) \ 8
+            Assert.Contains(Enumerable.Range(30 + 5 * w + 1, w - 2).SelectMany(Function(x) Enumerable.Range(20 + 2 * h + 1, h - 2).Select(Function(y) bmp.GetPixel(x, y).ToArgb())),
+                            Function(c) c <> Color.LightGray.ToArgb())
         End Using
     End Sub
 
