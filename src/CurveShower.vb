@@ -161,6 +161,7 @@ Public Class CurveShower
     Private Sub CurveShower_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         ' The scales and origin depend on Width and Height, so the bitmap is rebuilt at the new
         ' size and everything is redrawn.
+        If bmpBG IsNot Nothing Then bmpBG.Dispose()
         bmpBG = New Bitmap(Me.Width, Me.Height)
         If IsDataFitted Then
             Call LoadCurveData()
@@ -240,13 +241,13 @@ Public Class CurveShower
                     StartUnitY = Math.Floor(MinValueY / GridY)
                     EndUnitY = UnitCount
                     UnitCount = EndUnitY - StartUnitY   '新的意义
-                    SideBlack = g.MeasureString(EndUnitY * UnitCount, txtFont).Width
+                    SideBlack = g.MeasureString(GridY * EndUnitY, txtFont).Width
                 Else
                     GetGridSet(-MinValueY, GridY, UnitCount)
                     StartUnitY = -UnitCount
                     EndUnitY = Math.Ceiling(MaxValueY / GridY)
                     UnitCount = EndUnitY - StartUnitY   '新的意义
-                    SideBlack = g.MeasureString(-StartUnitY * UnitCount, txtFont).Width
+                    SideBlack = g.MeasureString(GridY * StartUnitY, txtFont).Width
                 End If
                 'StartUnitY,EndUnitY已经有
                 ScaleY = (Me.Height - Margin_Top - Margin_Bottom) / (GridY * UnitCount)
@@ -259,6 +260,7 @@ Public Class CurveShower
             ' This only ever widens the left margin so the widest Y label fits. It never shrinks
             ' back when a later data set has narrower labels.
             If SideBlack > Margin_Left Then Margin_Left = SideBlack
+            g.Dispose()
 
             '加载X节点数据
             If MinValueX >= 0 Then
@@ -360,6 +362,8 @@ Public Class CurveShower
                     bmpBG.Save(Fn, Imaging.ImageFormat.Tiff)
                 Case "GIF"
                     bmpBG.Save(Fn, Imaging.ImageFormat.Gif)
+                Case Else
+                    Throw New NotSupportedException("不支持此文件格式！")
             End Select
             Return True
         Catch ex As Exception
