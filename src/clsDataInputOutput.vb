@@ -50,6 +50,8 @@ Public Class clsDataInputOutput
                 Dim txtReader As StreamReader = Nothing
                 Try
                     Dim i As Integer, j As Integer
+                    ' The rows are read into od and become the plate only once all 8 are read.
+                    Dim od(Axis_Row, Axis_Col) As Double
                     Dim strline As String
                     '读数据
                     Dim mc As MatchCollection     '定义一个正则的匹配集合
@@ -72,9 +74,9 @@ Public Class clsDataInputOutput
                         If mc.Count = 12 Then                           '如果列数为12 否则不做处理
                             For j = 0 To 11
                                 Try
-                                    FinialData_OD(i, j) = CDbl(mc(j).Value)         '赋值
+                                    od(i, j) = CDbl(mc(j).Value)         '赋值
                                 Catch ex As Exception
-                                    FinialData_OD(i, j) = 9.999
+                                    od(i, j) = 9.999
                                 End Try
                             Next
                             i = i + 1                                       '下一行
@@ -85,9 +87,9 @@ Public Class clsDataInputOutput
                         End If
                     Loop
                     txtReader.Close()                                       '关闭文件
-                    ' Fewer than 8 plate rows is a bad file too: the rows not reached would keep
-                    ' the previous plate's values.
+                    ' Fewer than 8 plate rows is a bad file too, and the previous plate stays.
                     If i <= 7 Then Throw New InvalidDataException(ParFileName)
+                    FinialData_OD = od
                 Catch ex As Exception
                     If txtReader IsNot Nothing Then txtReader.Close()
                     MsgBox("数据文件错误！请检查文件是否存在，以及文件格式是否正确！", MsgBoxStyle.Critical, "数据导入出错")

@@ -155,6 +155,7 @@ Public Class JobsDataTests
             Main.dlgOpen.FileName = cut
             Main.mnuLoadDataFromFile.PerformClick()
             Assert.Equal({"数据载入: 数据已载入！", "数据导入出错: 数据文件错误！请检查文件是否存在，以及文件格式是否正确！"}, b.Texts)
+            Assert.Equal(PlateOD(3, 5), FinialData_OD(3, 5))
         End Using
     End Sub
 
