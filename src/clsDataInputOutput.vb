@@ -47,9 +47,11 @@ Public Class clsDataInputOutput
         Dim FileType As String = Microsoft.VisualBasic.Right(ParFileName, 3).ToUpper
         Select Case FileType
             Case "TXT"
+                Dim txtReader As StreamReader = Nothing
                 Try
-                    Dim txtReader As StreamReader
                     Dim i As Integer, j As Integer
+                    ' The rows are read into od and become the plate only once all 8 are read.
+                    Dim od(Axis_Row, Axis_Col) As Double
                     Dim strline As String
                     '读数据
                     Dim mc As MatchCollection     '定义一个正则的匹配集合
@@ -61,8 +63,7 @@ Public Class clsDataInputOutput
                     i = 0                                                   '指定 行索引为0 
                     Do While i <= 7                               '进行循环,开头不能有空行,否则下述索引会出错.
                         ' On an empty file ReadLine returns Nothing, Replace throws, and the catch
-                        ' returns False. With fewer than 8 valid rows, the rows not reached keep
-                        ' their earlier values.
+                        ' returns False.
                         strline = txtReader.ReadLine                            '每次读一行
                         '处理导入*.**的也为合法数据
                         strline = strline.Replace("*.***", "9.999")
@@ -73,9 +74,9 @@ Public Class clsDataInputOutput
                         If mc.Count = 12 Then                           '如果列数为12 否则不做处理
                             For j = 0 To 11
                                 Try
-                                    FinialData_OD(i, j) = CDbl(mc(j).Value)         '赋值
+                                    od(i, j) = CDbl(mc(j).Value)         '赋值
                                 Catch ex As Exception
-                                    FinialData_OD(i, j) = 9.999
+                                    od(i, j) = 9.999
                                 End Try
                             Next
                             i = i + 1                                       '下一行
@@ -86,15 +87,19 @@ Public Class clsDataInputOutput
                         End If
                     Loop
                     txtReader.Close()                                       '关闭文件
+                    ' Fewer than 8 plate rows is a bad file too, and the previous plate stays.
+                    If i <= 7 Then Throw New InvalidDataException(ParFileName)
+                    FinialData_OD = od
                 Catch ex As Exception
+                    If txtReader IsNot Nothing Then txtReader.Close()
                     MsgBox("数据文件错误！请检查文件是否存在，以及文件格式是否正确！", MsgBoxStyle.Critical, "数据导入出错")
                     Return False
                 End Try
 
             Case "XLS"
-
+                Dim xlApp As Excel.Application = Nothing
                 Try
-                    Dim xlApp As New Excel.Application
+                    xlApp = New Excel.Application
                     Dim mybooks As Excel.Workbook
                     Dim mysheets As Excel.Worksheet
                     Dim arrStrs(,) As Object, i As Integer, j As Integer, strline As String
@@ -187,6 +192,11 @@ Public Class clsDataInputOutput
                     mysheets = Nothing
                     System.GC.Collect()
                 Catch ex As Exception
+                    ' Excel is quit here too, or its hidden process would stay running.
+                    If xlApp IsNot Nothing Then
+                        xlApp.Quit()
+                        If Marshal.IsComObject(xlApp) Then Marshal.ReleaseComObject(xlApp)
+                    End If
                     MsgBox(ex.Message, MsgBoxStyle.Critical, "数据导入错误")
                     Return False
                 End Try
@@ -240,7 +250,8 @@ Public Class clsDataInputOutput
             Exit Sub
         End Try
 
-        Select Case pFileType
+        ' A preview is always shown in Excel, whatever file type was set.
+        Select Case If(IsPrintPreview, 1, pFileType)
             Case 0 '导出TXT格式
                 OutPutToTXT()
             Case Else '导出XLS格式
@@ -352,9 +363,10 @@ Public Class clsDataInputOutput
     ''' </summary>
     ''' <remarks></remarks>
     Private Sub OutPutToExcel()
+        Dim xlApp As Excel.Application = Nothing
         Try
 
-            Dim xlApp As New Excel.Application
+            xlApp = New Excel.Application
             Dim xlBook0, xlBook As Excel.Workbook
             Dim mysheets As Excel.Worksheet
             Dim arrModSetting(,) As Object
@@ -367,6 +379,8 @@ Public Class clsDataInputOutput
             If dfile.Exists = False Then
                 MsgBox("模板文件丢失，数据不能导出！" & vbCrLf & "请检查模板文件是否存在：" & vbCrLf & strModFileName, MsgBoxStyle.Critical, "Excel导出错误")
                 SaveResults = False
+                xlApp.Quit()
+                If Marshal.IsComObject(xlApp) Then Marshal.ReleaseComObject(xlApp)
                 Exit Sub
             End If
 
@@ -470,6 +484,11 @@ Public Class clsDataInputOutput
             End Try
 
         Catch ex As Exception
+            ' A step before the sheet was filled failed, so no preview is open either: Excel is quit.
+            If xlApp IsNot Nothing Then
+                xlApp.Quit()
+                If Marshal.IsComObject(xlApp) Then Marshal.ReleaseComObject(xlApp)
+            End If
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Excel导出错误")
             SaveResults = False
         End Try

@@ -52,6 +52,12 @@ Public Class JobsDataTests
             clickC3()
             Assert.Equal(FinialData_VL(2, 2).ToString, Main.txtCU.Text)
             Assert.NotEqual(FinialData_OD(2, 2), FinialData_VL(2, 2))
+            ' Resized, the grid draws the values again: well C6 shows text over its light gray.
+            grid.Width += 24
+            Dim bmp As Bitmap = grid.GetType().GetField("bmpBG", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(grid)
+            Dim w As Integer = (grid.Width - 30) \ 12, h As Integer = (grid.Height - 20) \ 8
+            Assert.Contains(Enumerable.Range(30 + 5 * w + 1, w - 2).SelectMany(Function(x) Enumerable.Range(20 + 2 * h + 1, h - 2).Select(Function(y) bmp.GetPixel(x, y).ToArgb())),
+                            Function(c) c <> Color.LightGray.ToArgb())
         End Using
     End Sub
 
@@ -135,6 +141,21 @@ Public Class JobsDataTests
             Assert.StartsWith("A ", lines(1))
             Assert.StartsWith("A " & Math.Round(FinialData_VL(0, 0), 3) & ",", lines(10))
             Assert.Contains(lines, Function(l) l.StartsWith("单波长测量："))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TxtPlateWithTooFewRowsIsRefused()
+        Using k As New Kept("History.txt"), b As New Boxes
+            Dim full As String = PlateFile("full.txt"), cut As String = PlateFile("cut.txt", 0.5)
+            ' The header and rows A to G: row H is missing.
+            File.WriteAllLines(cut, File.ReadAllLines(cut).Take(8))
+            Main.dlgOpen.FileName = full
+            Main.mnuLoadDataFromFile.PerformClick()
+            Main.dlgOpen.FileName = cut
+            Main.mnuLoadDataFromFile.PerformClick()
+            Assert.Equal({"数据载入: 数据已载入！", "数据导入出错: 数据文件错误！请检查文件是否存在，以及文件格式是否正确！"}, b.Texts)
+            Assert.Equal(PlateOD(3, 5), FinialData_OD(3, 5))
         End Using
     End Sub
 
