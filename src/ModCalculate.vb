@@ -365,10 +365,14 @@ LocalERR:
             Tmp2 = str18(Left(Exp, pos - 1))
             str18 = Tmp1 + Tmp2
         Else
-            pos = InStr(2, Exp, "-")
-            ' A '-' right after an operator or bracket is a sign. In "2*-3" the first '-' follows
-            ' '*', so the '*' split runs and gives 2 * -3 = -6.
-            If pos > 0 AndAlso InStr(1, "(*+-/", Mid(Exp, pos - 1, 1)) <= 0 Then
+            pos = InStrRev(Exp, "-")
+            ' A '-' right after an operator or bracket is a sign. The last other '-' splits, so
+            ' a-b-c is (a-b)-c. In "2*-3" the only '-' follows '*', so the '*' split runs and gives
+            ' 2 * -3 = -6.
+            Do While pos > 1 AndAlso InStr(1, "(*+-/", Mid(Exp, pos - 1, 1)) > 0
+                pos = InStrRev(Exp, "-", pos - 1)
+            Loop
+            If pos > 1 Then
                 Tmp1 = str18(Mid(Exp, pos + 1))
                 Tmp2 = str18(Left(Exp, pos - 1))
                 str18 = Tmp2 - Tmp1
@@ -379,7 +383,7 @@ LocalERR:
                     Tmp2 = str18(Left(Exp, pos - 1))
                     str18 = Tmp1 * Tmp2
                 Else
-                    pos = InStr(1, Exp, "/")
+                    pos = InStrRev(Exp, "/")
                     If pos > 0 Then
                         Tmp1 = str18(Mid(Exp, pos + 1))
                         Tmp2 = str18(Left(Exp, pos - 1))

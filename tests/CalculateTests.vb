@@ -65,6 +65,10 @@ Public Class CalculateTests
         Assert.Equal(0.2 * 2 + 2 / 10, CutOffValue, 6)
         Assert.Contains("Cutoff值：0.6" & vbCrLf & "CV(OD)：10%" & vbCrLf, CalInfo)
         Assert.DoesNotContain("CV(浓度)", CalInfo)
+        ' Chained subtractions and divisions go from left to right.
+        CurrentSolution.CutOffExpression = "P-N-N/2/2"
+        CalCutOff()
+        Assert.Equal(2 - 0.2 - 0.2 / 2 / 2, CutOffValue, 6)
     End Sub
 
     <Fact>
