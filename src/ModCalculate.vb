@@ -518,7 +518,7 @@ LocalERR:
                     IsDataFitted = True
                 End If
             Case enuCalMethod.M_Linear '直线回归
-                LoadStd_OD(CurrentSolution)
+                If Not LoadStd_OD(CurrentSolution) Then IsDataFitted = False : Exit Select
                 Dim lf As New clsLinearFitting
                 Dim fl As ModCalculate.enuLogFlag
                 fl = CType(CurrentSolution.LogFormat, ModCalculate.enuLogFlag)
@@ -540,7 +540,7 @@ LocalERR:
                     lf.CalculateFinialData(FinialData_OD, FinialData_VL, CurrentSolution.WithB_B0, fl)
                 End If
             Case enuCalMethod.M_Polynomial_A '三次回归
-                LoadStd_OD(CurrentSolution)
+                If Not LoadStd_OD(CurrentSolution) Then IsDataFitted = False : Exit Select
                 Dim pf As New clsPolynomial
                 Dim nTmp As Integer
                 nTmp = StdList.Length
@@ -565,7 +565,7 @@ LocalERR:
                     pf.CalculateFinialData(FinialData_OD, FinialData_VL, enuCalMethod.M_Polynomial_A)
                 End If
             Case enuCalMethod.M_Polynomial_B '三次回归
-                LoadStd_OD(CurrentSolution)
+                If Not LoadStd_OD(CurrentSolution) Then IsDataFitted = False : Exit Select
                 Dim pf As New clsPolynomial
                 Dim nTmp As Integer
                 nTmp = StdList.Length
@@ -589,7 +589,7 @@ LocalERR:
                 End If
 
             Case enuCalMethod.M_LogitLog
-                LoadStd_OD(CurrentSolution)
+                If Not LoadStd_OD(CurrentSolution) Then IsDataFitted = False : Exit Select
                 Dim lf As New clsLogit_logFitting
                 IsDataFitted = lf.CurveFit(StdList)
 
@@ -611,7 +611,7 @@ LocalERR:
                 End If
 
             Case enuCalMethod.M_4PL_A
-                LoadStd_OD(CurrentSolution)
+                If Not LoadStd_OD(CurrentSolution) Then IsDataFitted = False : Exit Select
                 Dim lf4 As New clsLM_Logistic4_A
                 ' 数据在这里提前存放就可以尽量和allfun函数原来类似方便手写
                 Dim nStd As Integer = StdList.Length
@@ -640,7 +640,7 @@ LocalERR:
                 OtherMemo = lf4.OtherMemo
             Case enuCalMethod.M_4PL_B
 
-                LoadStd_OD(CurrentSolution)
+                If Not LoadStd_OD(CurrentSolution) Then IsDataFitted = False : Exit Select
                 Dim lf4 As New clsLM_Logistic4_B
                 ' 数据在这里提前存放就可以尽量和allfun函数原来类似方便手写
                 Dim nStd As Integer = StdList.Length

@@ -95,6 +95,11 @@ Public Class CalculateTests
     Public Sub LinearPlain()
         Check(enuCalMethod.M_Linear, {0, 10, 20, 50, 100}, Function(c) 0.1 + 0.02 * c)
         Assert.Equal("Y=0.02X+0.1", GongShi)
+        ' A standard list that fails its check leaves nothing fitted on the last plate's standards.
+        Using New Boxes
+            Run(enuCalMethod.M_Linear, {10}, Function(c) 0.1 + 0.02 * c, 2, 90)
+        End Using
+        Assert.False(IsDataFitted)
     End Sub
 
     <Fact>
