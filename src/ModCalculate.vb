@@ -1369,7 +1369,7 @@ Finish:
                         ipvt(kmax) = k
                     End If
                 End If
-                If m - j + 1 > 1 Then
+                If m - j + 1 >= 1 Then
                     ReDim col(m - j + 1)
                     For i = 1 To m - j + 1
                         col(i) = a(j + i - 1, j)

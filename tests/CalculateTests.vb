@@ -139,6 +139,8 @@ Public Class CalculateTests
     <Fact>
     Public Sub FourPL_A()
         Check(enuCalMethod.M_4PL_A, {0, 10, 25, 50, 75, 100}, Function(c) 0.05 + 2 / (1 + Math.Exp(-0.06 * (c - 40))))
+        ' Exactly four standards: the last QR step has one row left.
+        Check(enuCalMethod.M_4PL_A, {10, 30, 60, 100}, Function(c) 0.05 + 1.5 / (1 + Math.Exp(-0.1 * (c - 50))))
     End Sub
 
     <Fact>
