@@ -1575,8 +1575,8 @@ Finish:
         End Function
 
         ''' <summary>
-        ''' The model is Y = (A - D)/[1 + (X/C)^B] + D. A is the OD at zero concentration and Y
-        ''' equals (A + D)/2 at X = C.
+        ''' The model is Y = (A - D)/[1 + (X/C)^B] + D. With B > 0, A is the OD at zero
+        ''' concentration (with B < 0, at high concentration), and Y equals (A + D)/2 at X = C.
         ''' </summary>
         Public Overrides Sub fcn(ByVal m As Integer, ByVal n As Integer, ByRef p() As Double, ByRef fvec() As Double, ByRef fjac(,) As Double, ByRef iflag As Integer)
             Dim i As Integer
@@ -1647,13 +1647,14 @@ Finish:
 
         ''' <summary>
         ''' This runs after CurveFit's ascending sort, so DataY(1) and DataY(m) are the ODs of the
-        ''' lowest and highest standard. B starts at 2/range and C at the middle of the
-        ''' concentration range.
+        ''' lowest and highest standard. B starts at 2/range, or -2/range when the OD rises (A, the
+        ''' highest OD, then lies at high concentration), and C at the middle of the concentration
+        ''' range.
         ''' </summary>
         Public Overrides Sub InitialParameters(ByRef P() As Double, ByRef DataX() As Double, ByRef DataY() As Double)
             If DataY(1) <= DataY(m) Then
                 P(1) = DataY(m)
-                P(2) = 2 / (DataX(m) - DataX(1))
+                P(2) = -2 / (DataX(m) - DataX(1))
                 P(3) = 0.5 * (DataX(m) + DataX(1))
                 P(4) = DataY(1)
             Else

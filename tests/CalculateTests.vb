@@ -146,6 +146,8 @@ Public Class CalculateTests
     <Fact>
     Public Sub FourPL_B()
         Check(enuCalMethod.M_4PL_B, {5, 10, 25, 50, 100, 200}, Function(c) (0.05 - 2.2) / (1 + (c / 40) ^ 1.5) + 2.2)
+        ' A rising curve whose middle lies above the top standard.
+        Check(enuCalMethod.M_4PL_B, {1, 5, 20, 50, 100, 200}, Function(c) (0.1 - 2) / (1 + c / 300) + 2)
     End Sub
 
     <Fact>
