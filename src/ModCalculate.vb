@@ -789,7 +789,7 @@ LocalERR:
         Friend Const p001 As Double = 0.001
         Friend Const p0001 As Double = 0.0001
         Friend Const zero As Double = 0.0
-        Friend Const SingleEpsilon As Single = Single.Epsilon
+        Friend Const MachineEpsilon As Double = 2.2204460492503131E-16
         Friend Const DoubleEpsilon As Double = Double.Epsilon
 
         Public Function CurveFit(ByRef DataX() As Double, ByRef DataY() As Double) As Boolean
@@ -1042,7 +1042,7 @@ LocalERR:
             Dim wa2(n) As Double
             Dim wa3(n) As Double
             Dim wa4(m) As Double
-            epsmch = SingleEpsilon
+            epsmch = MachineEpsilon
             info = 0
             iflag = 0
             nfev = 0
@@ -1338,7 +1338,7 @@ Finish:
             Dim sum, temp As Double
             Dim col() As Double
             Dim wa(n) As Double
-            epsmch = SingleEpsilon
+            epsmch = MachineEpsilon
             ReDim col(m)
             For j = 1 To n
                 For i = 1 To m
@@ -1404,7 +1404,7 @@ Finish:
                     For i = 1 To m - j
                         col(i) = a(i + jp1 - 1, k)
                     Next
-                    acnorm(k) = enorm(m - j, col)
+                    rdiag(k) = enorm(m - j, col)
                     wa(k) = rdiag(k)
                 Next
                 rdiag(j) = -ajnorm
