@@ -365,10 +365,14 @@ LocalERR:
             Tmp2 = str18(Left(Exp, pos - 1))
             str18 = Tmp1 + Tmp2
         Else
-            pos = InStr(2, Exp, "-")
-            ' A '-' right after an operator or bracket is a sign. In "2*-3" the first '-' follows
-            ' '*', so the '*' split runs and gives 2 * -3 = -6.
-            If pos > 0 AndAlso InStr(1, "(*+-/", Mid(Exp, pos - 1, 1)) <= 0 Then
+            pos = InStrRev(Exp, "-")
+            ' A '-' right after an operator or bracket is a sign. The last other '-' splits, so
+            ' a-b-c is (a-b)-c. In "2*-3" the only '-' follows '*', so the '*' split runs and gives
+            ' 2 * -3 = -6.
+            Do While pos > 1 AndAlso InStr(1, "(*+-/", Mid(Exp, pos - 1, 1)) > 0
+                pos = InStrRev(Exp, "-", pos - 1)
+            Loop
+            If pos > 1 Then
                 Tmp1 = str18(Mid(Exp, pos + 1))
                 Tmp2 = str18(Left(Exp, pos - 1))
                 str18 = Tmp2 - Tmp1
@@ -379,7 +383,7 @@ LocalERR:
                     Tmp2 = str18(Left(Exp, pos - 1))
                     str18 = Tmp1 * Tmp2
                 Else
-                    pos = InStr(1, Exp, "/")
+                    pos = InStrRev(Exp, "/")
                     If pos > 0 Then
                         Tmp1 = str18(Mid(Exp, pos + 1))
                         Tmp2 = str18(Left(Exp, pos - 1))
@@ -514,7 +518,7 @@ LocalERR:
                     IsDataFitted = True
                 End If
             Case enuCalMethod.M_Linear '直线回归
-                LoadStd_OD(CurrentSolution)
+                If Not LoadStd_OD(CurrentSolution) Then IsDataFitted = False : Exit Select
                 Dim lf As New clsLinearFitting
                 Dim fl As ModCalculate.enuLogFlag
                 fl = CType(CurrentSolution.LogFormat, ModCalculate.enuLogFlag)
@@ -536,7 +540,7 @@ LocalERR:
                     lf.CalculateFinialData(FinialData_OD, FinialData_VL, CurrentSolution.WithB_B0, fl)
                 End If
             Case enuCalMethod.M_Polynomial_A '三次回归
-                LoadStd_OD(CurrentSolution)
+                If Not LoadStd_OD(CurrentSolution) Then IsDataFitted = False : Exit Select
                 Dim pf As New clsPolynomial
                 Dim nTmp As Integer
                 nTmp = StdList.Length
@@ -561,7 +565,7 @@ LocalERR:
                     pf.CalculateFinialData(FinialData_OD, FinialData_VL, enuCalMethod.M_Polynomial_A)
                 End If
             Case enuCalMethod.M_Polynomial_B '三次回归
-                LoadStd_OD(CurrentSolution)
+                If Not LoadStd_OD(CurrentSolution) Then IsDataFitted = False : Exit Select
                 Dim pf As New clsPolynomial
                 Dim nTmp As Integer
                 nTmp = StdList.Length
@@ -585,7 +589,7 @@ LocalERR:
                 End If
 
             Case enuCalMethod.M_LogitLog
-                LoadStd_OD(CurrentSolution)
+                If Not LoadStd_OD(CurrentSolution) Then IsDataFitted = False : Exit Select
                 Dim lf As New clsLogit_logFitting
                 IsDataFitted = lf.CurveFit(StdList)
 
@@ -607,7 +611,7 @@ LocalERR:
                 End If
 
             Case enuCalMethod.M_4PL_A
-                LoadStd_OD(CurrentSolution)
+                If Not LoadStd_OD(CurrentSolution) Then IsDataFitted = False : Exit Select
                 Dim lf4 As New clsLM_Logistic4_A
                 ' 数据在这里提前存放就可以尽量和allfun函数原来类似方便手写
                 Dim nStd As Integer = StdList.Length
@@ -636,7 +640,7 @@ LocalERR:
                 OtherMemo = lf4.OtherMemo
             Case enuCalMethod.M_4PL_B
 
-                LoadStd_OD(CurrentSolution)
+                If Not LoadStd_OD(CurrentSolution) Then IsDataFitted = False : Exit Select
                 Dim lf4 As New clsLM_Logistic4_B
                 ' 数据在这里提前存放就可以尽量和allfun函数原来类似方便手写
                 Dim nStd As Integer = StdList.Length
@@ -785,7 +789,7 @@ LocalERR:
         Friend Const p001 As Double = 0.001
         Friend Const p0001 As Double = 0.0001
         Friend Const zero As Double = 0.0
-        Friend Const SingleEpsilon As Single = Single.Epsilon
+        Friend Const MachineEpsilon As Double = 2.2204460492503131E-16
         Friend Const DoubleEpsilon As Double = Double.Epsilon
 
         Public Function CurveFit(ByRef DataX() As Double, ByRef DataY() As Double) As Boolean
@@ -1038,7 +1042,7 @@ LocalERR:
             Dim wa2(n) As Double
             Dim wa3(n) As Double
             Dim wa4(m) As Double
-            epsmch = SingleEpsilon
+            epsmch = MachineEpsilon
             info = 0
             iflag = 0
             nfev = 0
@@ -1334,7 +1338,7 @@ Finish:
             Dim sum, temp As Double
             Dim col() As Double
             Dim wa(n) As Double
-            epsmch = SingleEpsilon
+            epsmch = MachineEpsilon
             ReDim col(m)
             For j = 1 To n
                 For i = 1 To m
@@ -1365,7 +1369,7 @@ Finish:
                         ipvt(kmax) = k
                     End If
                 End If
-                If m - j + 1 > 1 Then
+                If m - j + 1 >= 1 Then
                     ReDim col(m - j + 1)
                     For i = 1 To m - j + 1
                         col(i) = a(j + i - 1, j)
@@ -1400,7 +1404,7 @@ Finish:
                     For i = 1 To m - j
                         col(i) = a(i + jp1 - 1, k)
                     Next
-                    acnorm(k) = enorm(m - j, col)
+                    rdiag(k) = enorm(m - j, col)
                     wa(k) = rdiag(k)
                 Next
                 rdiag(j) = -ajnorm
@@ -1571,8 +1575,8 @@ Finish:
         End Function
 
         ''' <summary>
-        ''' The model is Y = (A - D)/[1 + (X/C)^B] + D. A is the OD at zero concentration and Y
-        ''' equals (A + D)/2 at X = C.
+        ''' The model is Y = (A - D)/[1 + (X/C)^B] + D. With B > 0, A is the OD at zero
+        ''' concentration (with B < 0, at high concentration), and Y equals (A + D)/2 at X = C.
         ''' </summary>
         Public Overrides Sub fcn(ByVal m As Integer, ByVal n As Integer, ByRef p() As Double, ByRef fvec() As Double, ByRef fjac(,) As Double, ByRef iflag As Integer)
             Dim i As Integer
@@ -1643,13 +1647,14 @@ Finish:
 
         ''' <summary>
         ''' This runs after CurveFit's ascending sort, so DataY(1) and DataY(m) are the ODs of the
-        ''' lowest and highest standard. B starts at 2/range and C at the middle of the
-        ''' concentration range.
+        ''' lowest and highest standard. B starts at 2/range, or -2/range when the OD rises (A, the
+        ''' highest OD, then lies at high concentration), and C at the middle of the concentration
+        ''' range.
         ''' </summary>
         Public Overrides Sub InitialParameters(ByRef P() As Double, ByRef DataX() As Double, ByRef DataY() As Double)
             If DataY(1) <= DataY(m) Then
                 P(1) = DataY(m)
-                P(2) = 2 / (DataX(m) - DataX(1))
+                P(2) = -2 / (DataX(m) - DataX(1))
                 P(3) = 0.5 * (DataX(m) + DataX(1))
                 P(4) = DataY(1)
             Else

@@ -65,6 +65,10 @@ Public Class CalculateTests
         Assert.Equal(0.2 * 2 + 2 / 10, CutOffValue, 6)
         Assert.Contains("Cutoff值：0.6" & vbCrLf & "CV(OD)：10%" & vbCrLf, CalInfo)
         Assert.DoesNotContain("CV(浓度)", CalInfo)
+        ' Chained subtractions and divisions go from left to right.
+        CurrentSolution.CutOffExpression = "P-N-N/2/2"
+        CalCutOff()
+        Assert.Equal(2 - 0.2 - 0.2 / 2 / 2, CutOffValue, 6)
     End Sub
 
     <Fact>
@@ -91,6 +95,11 @@ Public Class CalculateTests
     Public Sub LinearPlain()
         Check(enuCalMethod.M_Linear, {0, 10, 20, 50, 100}, Function(c) 0.1 + 0.02 * c)
         Assert.Equal("Y=0.02X+0.1", GongShi)
+        ' A standard list that fails its check leaves nothing fitted on the last plate's standards.
+        Using New Boxes
+            Run(enuCalMethod.M_Linear, {10}, Function(c) 0.1 + 0.02 * c, 2, 90)
+        End Using
+        Assert.False(IsDataFitted)
     End Sub
 
     <Fact>
@@ -130,11 +139,15 @@ Public Class CalculateTests
     <Fact>
     Public Sub FourPL_A()
         Check(enuCalMethod.M_4PL_A, {0, 10, 25, 50, 75, 100}, Function(c) 0.05 + 2 / (1 + Math.Exp(-0.06 * (c - 40))))
+        ' Exactly four standards: the last QR step has one row left.
+        Check(enuCalMethod.M_4PL_A, {10, 30, 60, 100}, Function(c) 0.05 + 1.5 / (1 + Math.Exp(-0.1 * (c - 50))))
     End Sub
 
     <Fact>
     Public Sub FourPL_B()
         Check(enuCalMethod.M_4PL_B, {5, 10, 25, 50, 100, 200}, Function(c) (0.05 - 2.2) / (1 + (c / 40) ^ 1.5) + 2.2)
+        ' A rising curve whose middle lies above the top standard.
+        Check(enuCalMethod.M_4PL_B, {1, 5, 20, 50, 100, 200}, Function(c) (0.1 - 2) / (1 + c / 300) + 2)
     End Sub
 
     <Fact>
