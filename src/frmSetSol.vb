@@ -687,6 +687,7 @@ L1:
             IsNewSolution = False
             qryApplySolution = False
             tmpSol = Nothing
+            ShownSolution = ""
             tmpSol_Backup = tmpSol
             di = New DirectoryInfo(SolutionPathDefaults)
             fi = di.GetFiles("*.Sol")

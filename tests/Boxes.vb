@@ -25,8 +25,8 @@ Public Class Boxes
     End Sub
 
     Private Sub Tick_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Tick.Tick
-        For Each f As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form))
-            If Before.Contains(f) OrElse Not f.Modal Then Continue For
+        ' Only the topmost modal form is answered, as by a user: a form below it may wait for it.
+        For Each f As Form In Application.OpenForms.Cast(Of Form).Where(Function(o) Not Before.Contains(o) AndAlso o.Modal).Reverse().Take(1).ToList()
             If f.GetType().Name = "MessageBoxForm" Then
                 ' Mono's message box draws its text and keeps it in a private field.
                 Texts.Add(f.Text & ": " & f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f))

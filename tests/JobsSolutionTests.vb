@@ -32,7 +32,14 @@ Public Class JobsSolutionTests
             Assert.Equal("N*2.5", CurrentSolution.CutOffExpression)
             Assert.Contains(Main.mnuLoadSetting.DropDownItems.Cast(Of ToolStripMenuItem), Function(i) i.Text = name AndAlso i.Checked)
 
+            ' Opened from the menu, twice, the one editor shows the applied solution with no box.
+            Dim seen As Integer = b.Texts.Count
+            For i As Integer = 1 To 2
+                Main.mnuEditSetting.PerformClick()
+            Next
+            Assert.Equal(seen, b.Texts.Count)
             ed = Forms.frmSetSol
+            Assert.Equal(name, ed.cmbSolution.Text)
             ed.Show()
             Assert.Equal(name, ed.cmbSolution.Text)
             ed.BtnDelSolution.PerformClick()
