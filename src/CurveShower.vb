@@ -293,14 +293,14 @@ Public Class CurveShower
             End If
 
             Select Case CurrentSolution.DataFitting  '首先判断图像种类
-                Case FitPower.Linear
-                Case FitPower.AiJian_Relation, FitPower.SanDian_Qulian
+                Case enuCalMethod.M_None
+                Case enuCalMethod.M_Linear, enuCalMethod.M_LogitLog
                     Call MyDrawLine()
-                Case FitPower.N_ORDER_Relation, FitPower.TWO_ORDER_Relation
+                Case enuCalMethod.M_Polynomial_A, enuCalMethod.M_Polynomial_B
                     Call MyDrawPolynomialCurve()
-                Case FitPower.Logistice_A '认为Logistice_A可以用Logistice进行拟合
+                Case enuCalMethod.M_4PL_A '认为Logistice_A可以用Logistice进行拟合
                     Call MyDrawLogisticCurve(True)
-                Case FitPower.Logistice_B
+                Case enuCalMethod.M_4PL_B
                     Call MyDrawLogisticCurve(False)
             End Select
         Catch ex As Exception

@@ -82,7 +82,7 @@ Module ModCalculate
     ''' result.
     ''' </summary>
     Public Function CalculateCV(ByVal x() As Double) As Double
-        Dim SumSqrt, SumNum, Value As Double
+        Dim SumSqrt, SumNum As Double
         Dim n As Integer
         SumSqrt = 0.0
         SumNum = 0.0
@@ -101,8 +101,7 @@ Module ModCalculate
             'sd
             SumSqrt = Math.Sqrt(SumSqrt)
             'CV
-            Value = SumSqrt / SumNum
-            CalculateCV = Value
+            CalculateCV = SumSqrt / SumNum
         End If
     End Function
     ''' <summary>
@@ -113,7 +112,7 @@ Module ModCalculate
     Public Function CalSingleValue(ByVal OD As Double) As Double
         Dim Value, Temp As Double
         Dim j, k As Integer
-        Dim f, f3 As Double
+        Dim f As Double
 
         Try
             Select Case CurrentSolution.DataFitting
@@ -185,9 +184,9 @@ Module ModCalculate
                     If OD = a(4) Then
                         Value = 0
                     Else
-                        f3 = ((a(1) - OD) / (OD - a(4)))
-                        If f3 > 0 Then
-                            Value = f3 ^ (1 / a(2)) * a(3)
+                        f = ((a(1) - OD) / (OD - a(4)))
+                        If f > 0 Then
+                            Value = f ^ (1 / a(2)) * a(3)
                         Else
                             Value = 0
                         End If
@@ -255,7 +254,7 @@ Module ModCalculate
         CutOff = CutOff.Replace("P", PCValue)
         '计算出CutOffValue
         If CutOff = Nothing OrElse CutOff.Length > 0 Then
-            CutOffValue = str18(CutOff)
+            CutOffValue = EvaluateExpression(CutOff)
         Else
             CutOffValue = 0
         End If
@@ -265,7 +264,7 @@ Module ModCalculate
         PCExp = PCExp.Replace("P", PCValue)
         PCExp = PCExp.Replace("C", Math.Round(CutOffValue, 4))
         If PCExp = Nothing OrElse PCExp.Length > 0 Then
-            PositiveMinValue = str18(PCExp)
+            PositiveMinValue = EvaluateExpression(PCExp)
         Else
             PositiveMinValue = 0
         End If
@@ -276,7 +275,7 @@ Module ModCalculate
         NCExp = NCExp.Replace("P", PCValue)
         NCExp = NCExp.Replace("C", Math.Round(CutOffValue, 4))
         If NCExp = Nothing OrElse NCExp.Length > 0 Then
-            NegativeMaxValue = str18(NCExp)
+            NegativeMaxValue = EvaluateExpression(NCExp)
         Else
             NegativeMaxValue = 0
         End If
@@ -326,13 +325,13 @@ LocalERR:
     End Function
     '计算CutOff值
     '计算CutOff值在传入的字符串中。此字符串中有四则运算，同时有括号。
-    Public Function str18(ByRef Exp As String) As Double
+    Public Function EvaluateExpression(ByRef Exp As String) As Double
 
-        Dim Tmp1, Tmp2 As Double
-        Dim Tmp3 As Integer
+        Dim RightValue, LeftValue As Double
+        Dim InnerLength As Integer
         Dim pos As Integer
         Dim SubStr As String
-        If Exp = Nothing Then str18 = Nothing : Exit Function
+        If Exp = Nothing Then EvaluateExpression = Nothing : Exit Function
         '查找括号,查到括号就递归计算包含的内容，并计算括号内的值，再次填入内容，继续计算
         pos = InStr(1, Exp, "(") '取得带括号内容中括号的具体位置
 
@@ -340,9 +339,9 @@ LocalERR:
             '括号在最左边，或者左边紧邻的是运算符号，才计算括号内的值。
             If pos <= 1 OrElse InStr(1, "(*+-/", Mid(Exp, pos - 1, 1)) > 0 Then
                 SubStr = GetInners(Exp, pos + 1)  '括号内容
-                Tmp3 = Len(SubStr) '括号内的长度
-                SubStr = str18(SubStr) '再次计算括号内的内容
-                Exp = Mid(Exp, 1, pos - 1) & SubStr & Mid(Exp, pos + Tmp3 + 2)
+                InnerLength = Len(SubStr) '括号内的长度
+                SubStr = EvaluateExpression(SubStr) '再次计算括号内的内容
+                Exp = Mid(Exp, 1, pos - 1) & SubStr & Mid(Exp, pos + InnerLength + 2)
             End If
             pos = InStr(pos + 1, Exp, "(") '取得带括号内容中括号的具体位置
         Loop
@@ -351,9 +350,9 @@ LocalERR:
         pos = InStrRev(Exp, "int(")
         Do While pos > 0
             SubStr = GetInners(Exp, pos + 4)  '括号内容
-            Tmp3 = Len(SubStr) '括号内的长度
-            SubStr = Int(str18(SubStr)) '再次计算括号内的内容
-            Exp = Mid(Exp, 1, pos - 1) & SubStr & Mid(Exp, pos + Tmp3 + 5)
+            InnerLength = Len(SubStr) '括号内的长度
+            SubStr = Int(EvaluateExpression(SubStr)) '再次计算括号内的内容
+            Exp = Mid(Exp, 1, pos - 1) & SubStr & Mid(Exp, pos + InnerLength + 5)
             pos = InStrRev(Exp, "int(", pos)
         Loop
 
@@ -361,9 +360,9 @@ LocalERR:
         '没有括号,利用递归函数，从左到右取各个项的计算结果
         pos = InStr(2, Exp, "+")
         If pos > 0 Then
-            Tmp1 = str18(Mid(Exp, pos + 1))
-            Tmp2 = str18(Left(Exp, pos - 1))
-            str18 = Tmp1 + Tmp2
+            RightValue = EvaluateExpression(Mid(Exp, pos + 1))
+            LeftValue = EvaluateExpression(Left(Exp, pos - 1))
+            EvaluateExpression = RightValue + LeftValue
         Else
             pos = InStrRev(Exp, "-")
             ' A '-' right after an operator or bracket is a sign. The last other '-' splits, so
@@ -373,32 +372,32 @@ LocalERR:
                 pos = InStrRev(Exp, "-", pos - 1)
             Loop
             If pos > 1 Then
-                Tmp1 = str18(Mid(Exp, pos + 1))
-                Tmp2 = str18(Left(Exp, pos - 1))
-                str18 = Tmp2 - Tmp1
+                RightValue = EvaluateExpression(Mid(Exp, pos + 1))
+                LeftValue = EvaluateExpression(Left(Exp, pos - 1))
+                EvaluateExpression = LeftValue - RightValue
             Else
                 pos = InStr(1, Exp, "*")
                 If pos > 0 Then
-                    Tmp1 = str18(Mid(Exp, pos + 1))
-                    Tmp2 = str18(Left(Exp, pos - 1))
-                    str18 = Tmp1 * Tmp2
+                    RightValue = EvaluateExpression(Mid(Exp, pos + 1))
+                    LeftValue = EvaluateExpression(Left(Exp, pos - 1))
+                    EvaluateExpression = RightValue * LeftValue
                 Else
                     pos = InStrRev(Exp, "/")
                     If pos > 0 Then
-                        Tmp1 = str18(Mid(Exp, pos + 1))
-                        Tmp2 = str18(Left(Exp, pos - 1))
-                        str18 = Tmp2 / Tmp1
+                        RightValue = EvaluateExpression(Mid(Exp, pos + 1))
+                        LeftValue = EvaluateExpression(Left(Exp, pos - 1))
+                        EvaluateExpression = LeftValue / RightValue
                     Else
                         pos = InStr(1, Exp, "^")
                         If pos > 0 Then
-                            Tmp1 = str18(Mid(Exp, pos + 1))
-                            Tmp2 = str18(Left(Exp, pos - 1))
-                            str18 = Tmp2 ^ Tmp1
+                            RightValue = EvaluateExpression(Mid(Exp, pos + 1))
+                            LeftValue = EvaluateExpression(Left(Exp, pos - 1))
+                            EvaluateExpression = LeftValue ^ RightValue
                         Else
                             If Left(Exp, 1) = "-" Then
-                                str18 = -1 * Val(Mid(Exp, 2))
+                                EvaluateExpression = -1 * Val(Mid(Exp, 2))
                             Else
-                                str18 = Val(Exp)
+                                EvaluateExpression = Val(Exp)
                             End If
                         End If
 
@@ -443,7 +442,7 @@ LocalERR:
     ''' </summary>
     Private Function LoadStd_OD(ByVal sol As SysMod.stSysSolution) As Boolean
         Dim StdEiaValue() As String  '标准EIA
-        Dim Str_Renamed As String
+        Dim StdEntry As String
         Dim StdNum, PosNum As Integer
         Dim EiaRow, EiaCol As Integer
         Dim Tmp As Double
@@ -454,21 +453,21 @@ LocalERR:
                 Return False
             End If
 
-            StdEiaValue = CurrentSolution.StdList.Split(CType("|", Char))
+            StdEiaValue = CurrentSolution.StdList.Split("|"c)
             '定量定性生成标准曲线
             ReDim StdList(StdEiaValue.Length - 1)  '(2)存放对应浓度和OD的数组StdList.重载StdList
             For StdNum = 0 To StdList.Length - 1
-                Str_Renamed = StdEiaValue(StdNum)
-                PosNum = InStr(Str_Renamed, ":")
+                StdEntry = StdEiaValue(StdNum)
+                PosNum = InStr(StdEntry, ":")
                 Dim spanLst() As String 'EIA -> OD Start
                 Tmp = 0                 'EIA->OD Init
                 StdList(StdNum).TargetValue = Convert.ToDouble(Left(StdEiaValue(StdNum), PosNum - 1))
-                Str_Renamed = Mid(Str_Renamed, PosNum + 1)
-                spanLst = Str_Renamed.Split(CType(",", Char))  '这里的par取标准值的EIA点位
+                StdEntry = Mid(StdEntry, PosNum + 1)
+                spanLst = StdEntry.Split(","c)  '这里的par取标准值的EIA点位
                 For i As Integer = 0 To spanLst.Length - 1
-                    EiaCol = Asc(spanLst(i).Chars(0)) - 65
-                    EiaRow = Convert.ToInt32(Mid(spanLst(i), 2)) - 1
-                    Tmp += FinialData_OD(EiaCol, EiaRow)
+                    EiaRow = Asc(spanLst(i).Chars(0)) - 65
+                    EiaCol = Convert.ToInt32(Mid(spanLst(i), 2)) - 1
+                    Tmp += FinialData_OD(EiaRow, EiaCol)
                 Next i
                 StdList(StdNum).ODValue = Tmp / spanLst.Length '基于平均值的标准曲线
 
@@ -484,13 +483,13 @@ LocalERR:
     ''' </summary>
     Public Function CalculateFinialData() As Boolean
         Dim i, j As Integer
-        Dim OD As Double
-        Dim Concentration As Double
+        Dim ODCV As Double
+        Dim ConcentrationCV As Double
         Dim ConcentrationData() As Double
         Dim EiaData() As Double
-        Dim EiaDataCSPtr() As String '质控值Data
-        Dim EiaPtr As Integer
-        Dim EiaCol, EiaRow As Double
+        Dim CVWells() As String '质控值Data
+        Dim CVCount As Integer
+        Dim EiaRow, EiaCol As Integer
 
         NC = 0 'resetting intermediate value
         PC = 0 'resetting intermediate value
@@ -542,10 +541,10 @@ LocalERR:
             Case enuCalMethod.M_Polynomial_A '三次回归
                 If Not LoadStd_OD(CurrentSolution) Then IsDataFitted = False : Exit Select
                 Dim pf As New clsPolynomial
-                Dim nTmp As Integer
-                nTmp = StdList.Length
-                Dim XY(nTmp - 1) As System.Drawing.PointF
-                For i = 0 To nTmp - 1
+                Dim nStd As Integer
+                nStd = StdList.Length
+                Dim XY(nStd - 1) As System.Drawing.PointF
+                For i = 0 To nStd - 1
                     XY(i).X = StdList(i).ODValue
                     XY(i).Y = StdList(i).TargetValue
                 Next i
@@ -567,10 +566,10 @@ LocalERR:
             Case enuCalMethod.M_Polynomial_B '三次回归
                 If Not LoadStd_OD(CurrentSolution) Then IsDataFitted = False : Exit Select
                 Dim pf As New clsPolynomial
-                Dim nTmp As Integer
-                nTmp = StdList.Length
-                Dim XY(nTmp - 1) As System.Drawing.PointF
-                For i = 0 To nTmp - 1
+                Dim nStd As Integer
+                nStd = StdList.Length
+                Dim XY(nStd - 1) As System.Drawing.PointF
+                For i = 0 To nStd - 1
                     XY(i).X = StdList(i).TargetValue
                     XY(i).Y = StdList(i).ODValue
                 Next i
@@ -665,30 +664,30 @@ LocalERR:
                 OtherMemo = lf4.OtherMemo
         End Select
 
-        Dim ErrVal As String = ""
+        Dim CVInfo As String = ""
         '所有内容已经计算出，下面是一些统计计算，不占用全局变量
         If CurrentSolution.CVList <> "" Then
             '计算CV值在拟合后，再计算
             'CV值计算
-            EiaDataCSPtr = CurrentSolution.CVList.Split(Char.Parse(","))
+            CVWells = CurrentSolution.CVList.Split(","c)
             ' CVList is a comma list of wells such as "A1,B1", with the letter as the first array
             ' index. The concentration CV is added only for fitted methods, where FinialData_VL
             ' holds concentrations.
-            EiaPtr = EiaDataCSPtr.Length
+            CVCount = CVWells.Length
             '提取质控品的AbsData
-            ReDim EiaData(EiaPtr - 1)
-            ReDim ConcentrationData(EiaPtr - 1)
-            For i = 0 To EiaPtr - 1
-                EiaCol = Asc(EiaDataCSPtr(i).Chars(0)) - 65
-                EiaRow = Convert.ToInt32(Mid(EiaDataCSPtr(i), 2)) - 1
-                EiaData(i) = FinialData_OD(EiaCol, EiaRow)
-                ConcentrationData(i) = FinialData_VL(EiaCol, EiaRow)  '浓度数据
+            ReDim EiaData(CVCount - 1)
+            ReDim ConcentrationData(CVCount - 1)
+            For i = 0 To CVCount - 1
+                EiaRow = Asc(CVWells(i).Chars(0)) - 65
+                EiaCol = Convert.ToInt32(Mid(CVWells(i), 2)) - 1
+                EiaData(i) = FinialData_OD(EiaRow, EiaCol)
+                ConcentrationData(i) = FinialData_VL(EiaRow, EiaCol)  '浓度数据
             Next i
-            OD = CalculateCV(EiaData) * 100
-            ErrVal = "CV(OD)：" & Math.Round(OD, 2) & "%"
+            ODCV = CalculateCV(EiaData) * 100
+            CVInfo = "CV(OD)：" & Math.Round(ODCV, 2) & "%"
             If CurrentSolution.DataFitting <> enuCalMethod.M_None AndAlso CurrentSolution.DataFitting <> enuCalMethod.M_S_CO Then
-                Concentration = CalculateCV(ConcentrationData) * 100
-                ErrVal = ErrVal & vbTab & "CV(浓度)：" & Math.Round(Concentration, 2) & "%"
+                ConcentrationCV = CalculateCV(ConcentrationData) * 100
+                CVInfo = CVInfo & vbTab & "CV(浓度)：" & Math.Round(ConcentrationCV, 2) & "%"
             End If
         End If
         '设置曲线层中的小窗口中显示的标准曲线说明信息（不算具体数据）
@@ -759,7 +758,7 @@ LocalERR:
                   "阳性均值：" & Math.Round(PC, EPS_OD) & vbTab & _
                   "空白均值：" & Math.Round(ABS, EPS_OD) & vbTab & _
                   "Cutoff值：" & Math.Round(CutOffValue, EPS_OD) & vbCrLf & _
-                  ErrVal & vbCrLf & CalInfo
+                  CVInfo & vbCrLf & CalInfo
 
         CalInfo = CalInfo & vbCrLf & OtherMemo
         Return True
@@ -934,7 +933,6 @@ LocalERR:
         Public Overridable Sub fcn(ByVal m As Integer, ByVal n As Integer, ByRef p() As Double, ByRef fvec() As Double, ByRef fjac(,) As Double, ByRef iflag As Integer)
             Dim ExpTerm As Double
             Dim i As Integer
-            Dim OneValue As Double = 1
             Dim Ratio As Double
             ' fcn with iflag 1 must only write fvec. lmder evaluates trial points with iflag 1
             ' while fjac holds the QR factor of the last Jacobian.
@@ -942,15 +940,15 @@ LocalERR:
                 For i = 1 To m
                     ' The residual is observed minus model. fjac below holds derivatives of this
                     ' residual, not of the model, which is why every sign is flipped.
-                    fvec(i) = Y(i) - p(1) - p(3) / (OneValue + Math.Exp(-p(2) * (X(i) - p(4))))
+                    fvec(i) = Y(i) - p(1) - p(3) / (one + Math.Exp(-p(2) * (X(i) - p(4))))
                 Next
             ElseIf iflag = 2 Then
                 For i = 1 To m
                     ' With E = exp(-B(X-D)) and R = 1/(1+E), the derivatives are d/dA = -1, d/dB =
                     ' -C·R²·(X-D)·E, d/dC = -R and d/dD = C·R²·E·B.
-                    fjac(i, 1) = -OneValue
+                    fjac(i, 1) = -one
                     ExpTerm = Math.Exp(-p(2) * (X(i) - p(4)))
-                    Ratio = OneValue / (OneValue + ExpTerm)
+                    Ratio = one / (one + ExpTerm)
                     fjac(i, 2) = -p(3) * Ratio ^ 2 * (X(i) - p(4)) * ExpTerm
                     fjac(i, 3) = -Ratio
                     fjac(i, 4) = p(3) * Ratio ^ 2 * ExpTerm * p(2)
@@ -1003,19 +1001,18 @@ LocalERR:
         ''' parameters, or a negative tol, leaves info at 0.
         ''' </summary>
         Private Sub lmder1(ByVal m As Integer, ByVal n As Integer, ByRef xv() As Double, ByRef fvec() As Double, ByRef fjac(,) As Double, ByVal tol As Double, ByRef info As Integer, ByRef ipvt() As Integer)
-            Dim factor As Object = 100.0
+            Dim factor As Double = 100.0
             Dim ftol, gtol As Double
             Dim maxfev, mode, nfev, njev, nprint As Integer
             Dim xtol As Double
-            Dim zeroValue As Object = 0.0
             info = 0
-            If n <= 0 Or m < n Or tol < zeroValue Then
+            If n <= 0 Or m < n Or tol < zero Then
                 Exit Sub
             End If
             maxfev = 100 * (n + 1)
             ftol = tol
             xtol = tol
-            gtol = zeroValue
+            gtol = zero
             mode = 1
             nprint = 0
             lmder(m, n, xv, fvec, fjac, ftol, xtol, gtol, maxfev, mode, factor, nprint, info, nfev, njev, ipvt)
@@ -1488,8 +1485,8 @@ Finish:
         Private Function enorm(ByVal n As Integer, ByRef vec() As Double) As Double
             Dim agiant, floatn As Double
             Dim i As Integer
-            Dim rdwarf As Object = 3.834E-20
-            Dim rgiant As Object = 1.304E+19
+            Dim rdwarf As Double = 3.834E-20
+            Dim rgiant As Double = 1.304E+19
             Dim s1 As Double = 0
             Dim s2 As Double = 0
             Dim s3 As Double = 0
@@ -1667,7 +1664,7 @@ Finish:
     End Class
 
     '三次多项式拟合
-    Partial Public Class clsPolynomial
+    Public Class clsPolynomial
         Public a() As Double
         Public R2 As Double
         Public GongShi As String
@@ -2181,19 +2178,6 @@ Finish:
         M_Polynomial_B = 5
         M_4PL_A = 6
         M_4PL_B = 7
-    End Enum
-
-    ''' <summary>
-    ''' Curve kinds that CurveShower.LoadCurveData draws, numbered as stSysSolution.DataFitting.
-    ''' </summary>
-    Public Enum FitPower As Integer
-        Linear = 0
-        AiJian_Relation = 2
-        SanDian_Qulian = 3
-        N_ORDER_Relation = 4
-        TWO_ORDER_Relation = 5
-        Logistice_A = 6
-        Logistice_B = 7
     End Enum
 
     Public Enum enuLogFlag As Integer

@@ -139,7 +139,7 @@ err_handle:
     ''' reads, later minus earlier.
     ''' </summary>
     Public Enum enuMeasureMod As Short
-        BiChromatic = 0
+        MonoChromatic = 0
         DC = 1
         CD = 2
     End Enum

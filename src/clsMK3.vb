@@ -124,7 +124,7 @@ Public Class clsMK3
 
             '填入数据列表最后处理
             Select Case CurrentSolution.MeasureMod
-              Case enuMeasureMod.BiChromatic
+              Case enuMeasureMod.MonoChromatic
                 For i = 0 To 7
                   For j = 0 To 11
                     FinialData_OD(i, j) = OrigenData(0, i, j)
@@ -339,7 +339,7 @@ Public Class clsMK3
             strCmdList.Add("F" & (CurrentSolution.Filter1 + 1).ToString)
             strCmdList.Add("P")
             Select Case CurrentSolution.MeasureMod
-              Case enuMeasureMod.BiChromatic
+              Case enuMeasureMod.MonoChromatic
                 TottleMeasureTimes = 1
               Case enuMeasureMod.DC
                 TottleMeasureTimes = 2
