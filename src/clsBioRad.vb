@@ -31,7 +31,7 @@ Public Class clsBioRad
             ' The buffer is emptied before sending, so it holds only the reply to this command.
             strRsData = ""
             ' Frame sent: device name, space, command, carriage return.
-            Me.Write(DeviceName & " " & StrCmd & Chr(13))
+            Me.Write(DeviceName & " " & StrCmd & vbCr)
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "命令发送错误")
         End Try
@@ -76,7 +76,7 @@ Public Class clsBioRad
             If Not strRsData Like "*ERE ####*" Then Exit Sub
             If CmdIndex >= strCmdList.Count OrElse CmdIndex < 0 Then Exit Sub
             Dim curCmd As String = strCmdList(CmdIndex)
-            Dim Words() As String = curCmd.Split(Chr(32))
+            Dim Words() As String = curCmd.Split(" "c)
             ' Only the keyword before the first space selects the parser; the parameters do not
             ' matter here.
             Select Case Words(0)
@@ -92,7 +92,7 @@ Public Class clsBioRad
                     ' does not advance the list.
                     If InStr(NewLine, "ERE 0000") > 0 Then '读板完成需要分析数据
                         Select Case CurrentSolution.MeasureMod
-                            Case 0 ' 单波长读板
+                            Case enuMeasureMod.MonoChromatic ' 单波长读板
                                 ' 初始化数据---------------------
                                 Dim BeginIndex As Integer = strRsData.IndexOf(".begin")
                                 Dim EndIndex As Integer = strRsData.LastIndexOf(".end")
@@ -132,7 +132,7 @@ Public Class clsBioRad
                                         End If
                                     Loop Until NewLine Is Nothing
                                 End If
-                            Case 1 ' 双波长读板
+                            Case enuMeasureMod.DC ' 双波长读板
                                 Dim MeasureStep As Integer = 0
                                 Dim BeginIndex0 = strRsData.IndexOf(".begin")
                                 Dim EndIndex0 As Integer = strRsData.IndexOf(".end")
@@ -176,7 +176,7 @@ Public Class clsBioRad
                                         End If
                                     Loop Until NewLine Is Nothing
                                 End If
-                            Case 2 ' 时间波长读板
+                            Case enuMeasureMod.CD ' 时间波长读板
                                 ' Each timed read is a separate RPLATE reply holding one block.
                                 ' The last five characters must contain ".end", allowing for the
                                 ' trailing line break.
@@ -428,34 +428,34 @@ Public Class clsBioRad
                     MeasureTimeIndex = 0 '当前第几次时间波长读板
                     EiaRowIndex = 0
                     '--------------------------------------------------------------
-                    Dim str2Cmd As String = "RPLATE 2 "
+                    Dim ReadCmd As String = "RPLATE 2 "
                     ' 0 gives no shaking. 1 is low, 3 is high, and any other value is medium.
                     ' Duration is (ShakeTime + 1) * 5, e.g. 2 gives 15.
                     Select Case CurrentSolution.ShakeIntensity
                         Case 0 '震荡0秒
-                            str2Cmd &= "0 L"
+                            ReadCmd &= "0 L"
                         Case 1 '震荡低速
-                            str2Cmd &= ((CurrentSolution.ShakeTime + 1) * 5) & " L"
+                            ReadCmd &= ((CurrentSolution.ShakeTime + 1) * 5) & " L"
                         Case 3 '震荡高速
-                            str2Cmd &= ((CurrentSolution.ShakeTime + 1) * 5) & " H"
+                            ReadCmd &= ((CurrentSolution.ShakeTime + 1) * 5) & " H"
                         Case Else
-                            str2Cmd &= ((CurrentSolution.ShakeTime + 1) * 5) & " M"
+                            ReadCmd &= ((CurrentSolution.ShakeTime + 1) * 5) & " M"
                     End Select
                     ' + binds tighter than &, so the index is incremented before appending, e.g.
                     ' Filter1 0 is sent as 1.
-                    str2Cmd &= " " & CurrentSolution.Filter1 + 1  '第一参考滤光片
+                    ReadCmd &= " " & CurrentSolution.Filter1 + 1  '第一参考滤光片
                     Select Case CurrentSolution.MeasureMod
-                        Case 0 '单波长读板
+                        Case enuMeasureMod.MonoChromatic '单波长读板
                             TottleMeasureTimes = 1
-                            strCmdList.Add(str2Cmd)
-                        Case 1 '双波长读板
+                            strCmdList.Add(ReadCmd)
+                        Case enuMeasureMod.DC '双波长读板
                             TottleMeasureTimes = 1
-                            strCmdList.Add(str2Cmd & " " & CurrentSolution.Filter2 + 1) '第二参考滤光片
-                        Case 2 '时间波长读板
+                            strCmdList.Add(ReadCmd & " " & CurrentSolution.Filter2 + 1) '第二参考滤光片
+                        Case enuMeasureMod.CD '时间波长读板
                             TottleMeasureTimes = 2 '发几次读板命令
-                            strCmdList.Add(str2Cmd)
+                            strCmdList.Add(ReadCmd)
                             strCmdList.Add(EiaCmd_TimerSpan)
-                            strCmdList.Add(str2Cmd)
+                            strCmdList.Add(ReadCmd)
                     End Select
                     MStatus = enuMStatus.Waiting
                     Call ExecuteCmdList()

@@ -34,7 +34,7 @@ Public Class clsBioTek
             Me.PortName = "COM1"
             Me.BaudRate = 2400
             Me.ReadTimeout = 1000
-            Me.StopBits = 2
+            Me.StopBits = StopBits.Two
             Me.DataBits = 8
             Me.DtrEnable = True
             Me.RtsEnable = False

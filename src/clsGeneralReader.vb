@@ -97,7 +97,7 @@ Public Class clsGeneralReader
             Me.PortName = "COM1"
             Me.BaudRate = 9600
             Me.ReadTimeout = 1000
-            Me.StopBits = 1
+            Me.StopBits = StopBits.One
             Me.DataBits = 8
             Me.DtrEnable = True
             Me.RtsEnable = False

@@ -113,7 +113,7 @@ Public Class frmMain
         ' With DataFitting 0 there are no concentrations, so the OD array fills both slots of the
         ' grid.
         Select Case CurrentSolution.DataFitting
-            Case 0 '非量取法不画曲线
+            Case enuCalMethod.M_None '非量取法不画曲线
                 EiaDV.LoadEiaData(FinialData_OD, FinialData_OD, CurrentSolution.PositiveOperator, PositiveMinValue, CurrentSolution.NegativeOperator, NegativeMaxValue)
             Case Else
                 EiaDV.LoadEiaData(FinialData_OD, FinialData_VL, CurrentSolution.PositiveOperator, PositiveMinValue, CurrentSolution.NegativeOperator, NegativeMaxValue)
@@ -130,7 +130,7 @@ Public Class frmMain
         Select Case CurrentSolution.DataFitting
             ' Only fitting modes 1 to 7 produce concentrations. Any other mode falls back to the
             ' OD view, which also resets the menu checks and buttons.
-            Case 1, 2, 3, 4, 5, 6, 7
+            Case enuCalMethod.M_S_CO To enuCalMethod.M_4PL_B
                 EiaDV.LoadEiaData(FinialData_VL, FinialData_VL, CurrentSolution.PositiveOperator, PositiveMinValue, CurrentSolution.NegativeOperator, NegativeMaxValue)
             Case Else
                 ShowEia_OD()
@@ -143,7 +143,7 @@ Public Class frmMain
             ' If the reader is online, the first close is cancelled and a disconnect starts. The
             ' close is finished later from ReaderStatusChanged once the offline status arrives.
             ' While the reader stays online, every further close attempt is cancelled again.
-            If myReader.MStatus <> 0 Then
+            If myReader.MStatus <> MK3Status.eErrOffline Then
                 If IsOnFormQuit Then
                     e.Cancel = True
                     DisconnectReader()
@@ -367,42 +367,42 @@ Public Class frmMain
                         ' clsGeneralReader, which gets no UpdataProcess handler, so the progress
                         ' bar is not driven for it.
                         Select Case myReaderInfo.ShortName
-                            Case "Labsystem MK3"
+                            Case clsSupportReaderList.C_R_T_Labsystem
                                 reader = New clsMK3
                                 AddHandler reader.MeasureFinished, AddressOf ReaderMeasureFinished
                                 AddHandler reader.ReaderStatusChanged, AddressOf ReaderStatusChanged
                                 AddHandler reader.UpdataProcess, AddressOf ReaderUpdataProcess
                                 myReader = reader
 
-                            Case "BioTek 800/808"
+                            Case clsSupportReaderList.C_R_T_BioTek
                                 BioTekReader = New clsBioTek
                                 AddHandler BioTekReader.MeasureFinished, AddressOf ReaderMeasureFinished
                                 AddHandler BioTekReader.ReaderStatusChanged, AddressOf ReaderStatusChanged
                                 AddHandler BioTekReader.UpdataProcess, AddressOf ReaderUpdataProcess
                                 myReader = BioTekReader
 
-                            Case "BioRad 550/680"
+                            Case clsSupportReaderList.C_R_T_BioRad
                                 BioRadReader = New clsBioRad
                                 AddHandler BioRadReader.MeasureFinished, AddressOf ReaderMeasureFinished
                                 AddHandler BioRadReader.ReaderStatusChanged, AddressOf ReaderStatusChanged
                                 AddHandler BioRadReader.UpdataProcess, AddressOf ReaderUpdataProcess
                                 myReader = BioRadReader
 
-                            Case "Rayto"
+                            Case clsSupportReaderList.C_R_T_Rayto
                                 RaytoReader = New clsRayto
                                 AddHandler RaytoReader.MeasureFinished, AddressOf ReaderMeasureFinished
                                 AddHandler RaytoReader.ReaderStatusChanged, AddressOf ReaderStatusChanged
                                 AddHandler RaytoReader.UpdataProcess, AddressOf ReaderUpdataProcess
                                 myReader = RaytoReader
 
-                            Case "318MC"
+                            Case clsSupportReaderList.C_R_T_Sanco
                                 SancoReader = New clsSanco
                                 AddHandler SancoReader.MeasureFinished, AddressOf ReaderMeasureFinished
                                 AddHandler SancoReader.ReaderStatusChanged, AddressOf ReaderStatusChanged
                                 AddHandler SancoReader.UpdataProcess, AddressOf ReaderUpdataProcess
                                 myReader = SancoReader
 
-                            Case "HumaReader"
+                            Case clsSupportReaderList.C_R_T_HumaReader
                                 HumaReader = New clsHumaReader
                                 AddHandler HumaReader.MeasureFinished, AddressOf ReaderMeasureFinished
                                 AddHandler HumaReader.ReaderStatusChanged, AddressOf ReaderStatusChanged
@@ -646,8 +646,7 @@ Public Class frmMain
 
             dlgSaveFile.InitialDirectory = DataPathDefaults & CurrentSolutionName & "\"
             rs = dlgSaveFile.ShowDialog
-            ' The value 1 is DialogResult.OK.
-            If rs = 1 Then
+            If rs = DialogResult.OK Then
 
                 ' The exported data type follows the current view: 0 is OD and 1 is concentration.
                 If mnuViewOD.Checked Then '值为True代表显示的类型是OD值
@@ -660,9 +659,9 @@ Public Class frmMain
                 ' index.
                 Select Case Strings.Right(dlgSaveFile.FileName, 3).ToUpper
                     Case "TXT"
-                        formatstyle = 0
+                        formatstyle = FileType_TXT
                     Case "XLS"
-                        formatstyle = 1
+                        formatstyle = FileType_XLS
                     Case Else
                         MsgBox("暂时不支持将数据导出到此文件格式！", MsgBoxStyle.Critical, "数据导出错误")
                         Exit Sub
@@ -681,7 +680,7 @@ Public Class frmMain
         ' Errors are ignored so the setup dialog still opens and the reader is rebuilt even when
         ' the status check fails.
         On Error Resume Next
-        If Not myReader.mStatus = 0 Then
+        If Not myReader.mStatus = MK3Status.eErrOffline Then
             Select Case (MsgBox("此操作将使设备断开，是否继续？", vbOKCancel + MsgBoxStyle.Question, "设备正处于联机中"))
                 Case MsgBoxResult.Ok
                     mnuDisconnectReader_Click(sender, e)
@@ -748,11 +747,11 @@ Public Class frmMain
         End Try
 
         Select Case CurrentSolution.MeasureMod
-            Case 0
+            Case enuMeasureMod.MonoChromatic
                 Me.txtCalInfo.Text &= "单波长测量：" & fltds(CurrentSolution.Filter1) & vbCrLf
-            Case 1
+            Case enuMeasureMod.DC
                 Me.txtCalInfo.Text &= "双波长测量：" & fltds(CurrentSolution.Filter1) & Space(5) & fltds(CurrentSolution.Filter2) & vbCrLf
-            Case 2
+            Case enuMeasureMod.CD
                 Me.txtCalInfo.Text &= "固定时间测量：" & fltds(CurrentSolution.Filter1) & Space(5) & "时间间隔(s):" & CurrentSolution.MeasureSpanTime & vbCrLf
         End Select
         ' The blank value computed from ABSList is subtracted from all 8×12 wells before the
@@ -850,7 +849,7 @@ Public Class frmMain
         Try
             dlgOpen.InitialDirectory = DataPathDefaults
             Select Case dlgOpen.ShowDialog
-                Case MsgBoxResult.Ok
+                Case DialogResult.OK
                     If clsDataInputOutput.LoadEiaDataFromFile(dlgOpen.FileName) Then
 
                         CalculateFinialData()
@@ -898,8 +897,8 @@ Public Class frmMain
             Else
                 datatypestyle = 1
             End If
-            ' Print preview always uses format 1, whatever extension the last save used.
-            DataIO = New clsDataInputOutput(dlgSaveFile.FileName, datatypestyle, 1, OutputSettings.IsIncludeTblTittle, txtCalInfo.Lines)
+            ' Print preview always uses the .xls format, whatever extension the last save used.
+            DataIO = New clsDataInputOutput(dlgSaveFile.FileName, datatypestyle, FileType_XLS, OutputSettings.IsIncludeTblTittle, txtCalInfo.Lines)
             DataIO.DataPrintPreview()
         Catch ex As Exception
         End Try
@@ -916,7 +915,7 @@ Public Class frmMain
     End Sub
 
     Private Sub mnuSaveImg_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSaveImg.Click
-        If DlgSave.ShowDialog = MsgBoxResult.Ok Then
+        If DlgSave.ShowDialog = DialogResult.OK Then
             If CurveShower1.SaveImg(DlgSave.FileName) Then
                 MsgBox("图像保存成功", MsgBoxStyle.Information, "完成")
             End If
@@ -932,7 +931,7 @@ Public Class frmMain
                 Try
                     ' The curve tab requires fitted data and DataFitting of at least 2. Mode 1
                     ' shows concentrations but has no curve.
-                    If Not IsDataFitted OrElse CurrentSolution.DataFitting < 2 Then
+                    If Not IsDataFitted OrElse CurrentSolution.DataFitting < enuCalMethod.M_Linear Then
                         MsgBox("当前曲线不可用！", vbCritical + vbOKOnly, "曲线错误")
                         e.Cancel = True
                         Exit Sub

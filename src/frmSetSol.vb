@@ -428,8 +428,8 @@ L1:
 
             ' Written on every successful validation, so each saved file carries these header
             ' values.
-            tmpSol.FileType = 20307
-            tmpSol.Version = 4
+            tmpSol.FileType = SolutionFileType
+            tmpSol.Version = SolutionFileVersion
             tmpSol.MeasureMod = cmbMeasureMod.SelectedIndex
             ' The NumSpanTime range of 5 to 1000 fits in a Short.
             tmpSol.MeasureSpanTime = CShort(NumSpanTime.Value)
@@ -866,13 +866,12 @@ L1:
     Private Sub lblAbs_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblAbs.DoubleClick, _
         lblNc.DoubleClick, lblPc.DoubleClick, lblDef.DoubleClick, lblStd.DoubleClick, lblQC.DoubleClick, lblCV.DoubleClick, _
         lblGray.DoubleClick
-        Dim rt As MsgBoxResult
+        Dim rt As DialogResult
         Try
             rt = ColorDlg.ShowDialog()
-            ' ShowDialog returns a DialogResult, and it equals MsgBoxResult.Ok because both OK
-            ' values are 1. The chosen colour goes into the label's ForeColor, which is what
-            ' VolidateSolution saves.
-            If rt = MsgBoxResult.Ok Then
+            ' The chosen colour goes into the label's ForeColor, which is what VolidateSolution
+            ' saves.
+            If rt = DialogResult.OK Then
                 sender.forecolor = ColorDlg.Color
             End If
         Catch ex As Exception

@@ -124,7 +124,7 @@ Public Class frmSystemSetup
                 .SpSettings.DataRegExStr = clsSupportReaderList.DataRegExStrs(0)
                 .SpSettings.DataLen = 577
             End With
-            SystemSetSetup.ApplicationSettings.ReaderType = "通用型"
+            SystemSetSetup.ApplicationSettings.ReaderType = clsSupportReaderList.C_R_T_General
             SystemSetSetup.SaveSettings()
         End Try
         ' The window is shown again from the same instance, so the next Load shows these.
@@ -283,10 +283,10 @@ Public Class frmSystemSetup
                 End If
 
                 Select Case .SelectedValue.ToString
-                    Case "通用型"
+                    Case clsSupportReaderList.C_R_T_General
                         txtbyteLen.Enabled = True
                         cmbDataRegEx.Enabled = True
-                    Case "318MC"
+                    Case clsSupportReaderList.C_R_T_Sanco
                         txtbyteLen.Enabled = True
                         cmbDataRegEx.Enabled = True
                     Case Else

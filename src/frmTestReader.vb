@@ -333,8 +333,8 @@ Errorhandler:
     End Sub
 
     Private Sub btnSendCmd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSendCmd.Click
-        Dim dr As DialogResult = MsgBox("警告：如果向设备发送错误命令，可能导致设备的损坏，您是否继续发送该命令？", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "危险操作！")
-        If dr = DialogResult.Yes Then
+        Dim dr As MsgBoxResult = MsgBox("警告：如果向设备发送错误命令，可能导致设备的损坏，您是否继续发送该命令？", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "危险操作！")
+        If dr = MsgBoxResult.Yes Then
             If Not txtCmd.Text = "" Then
                 txtInfo.Text = txtInfo.Text & "执行命令[" & txtCmd.Text & "]" & vbCrLf
                 If mySp.IsOpen Then
@@ -355,8 +355,8 @@ Errorhandler:
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Try
-            Dim MsgResult As MsgBoxResult = OpenFileDialog1.ShowDialog()
-            If MsgResult = MsgBoxResult.Ok Then
+            Dim MsgResult As DialogResult = OpenFileDialog1.ShowDialog()
+            If MsgResult = DialogResult.OK Then
                 Dim myFile As String = OpenFileDialog1.FileName
                 byteRsData = My.Computer.FileSystem.ReadAllBytes(myFile)
                 Dim rEncode As Encoding = Encoding.GetEncoding(CmbEncoding.SelectedValue)
