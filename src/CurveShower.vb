@@ -173,7 +173,7 @@ Public Class CurveShower
 #Region "公共函数"
     '加载数据
     Public Sub LoadCurveData()
-        Dim i, SideBlack, UnitCount As Integer
+        Dim i, YLabelWidth, UnitCount As Integer
         Dim g As Graphics
         Try
             If IsDataFitted = False Then Call DrawDefaultBg() : Exit Sub
@@ -223,7 +223,7 @@ Public Class CurveShower
 
                 StartUnitY = 0
                 EndUnitY = UnitCount
-                SideBlack = g.MeasureString(GridY * EndUnitY, txtFont).Width
+                YLabelWidth = g.MeasureString(GridY * EndUnitY, txtFont).Width
             ElseIf MaxValueY < 0 Then '都是负数
                 GetGridSet(-MinValueY, GridY, UnitCount)
                 ScaleY = (Me.Height - Margin_Top - Margin_Bottom) / (GridY * UnitCount)
@@ -232,7 +232,7 @@ Public Class CurveShower
                 OriginPoint.Y = Margin_Top
                 StartUnitY = -UnitCount
                 EndUnitY = 0
-                SideBlack = g.MeasureString(GridY * StartUnitY, txtFont).Width
+                YLabelWidth = g.MeasureString(GridY * StartUnitY, txtFont).Width
             Else
                 If MaxValueY > -MinValueY Then
                     GetGridSet(MaxValueY, GridY, UnitCount)
@@ -241,13 +241,13 @@ Public Class CurveShower
                     StartUnitY = Math.Floor(MinValueY / GridY)
                     EndUnitY = UnitCount
                     UnitCount = EndUnitY - StartUnitY   '新的意义
-                    SideBlack = g.MeasureString(GridY * EndUnitY, txtFont).Width
+                    YLabelWidth = g.MeasureString(GridY * EndUnitY, txtFont).Width
                 Else
                     GetGridSet(-MinValueY, GridY, UnitCount)
                     StartUnitY = -UnitCount
                     EndUnitY = Math.Ceiling(MaxValueY / GridY)
                     UnitCount = EndUnitY - StartUnitY   '新的意义
-                    SideBlack = g.MeasureString(GridY * StartUnitY, txtFont).Width
+                    YLabelWidth = g.MeasureString(GridY * StartUnitY, txtFont).Width
                 End If
                 'StartUnitY,EndUnitY已经有
                 ScaleY = (Me.Height - Margin_Top - Margin_Bottom) / (GridY * UnitCount)
@@ -259,7 +259,7 @@ Public Class CurveShower
 
             ' This only ever widens the left margin so the widest Y label fits. It never shrinks
             ' back when a later data set has narrower labels.
-            If SideBlack > Margin_Left Then Margin_Left = SideBlack
+            If YLabelWidth > Margin_Left Then Margin_Left = YLabelWidth
             g.Dispose()
 
             '加载X节点数据

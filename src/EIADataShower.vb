@@ -175,7 +175,7 @@ Public Class EIADataShower
 
 
             For i = 0 To 11
-                Dim sz As System.Drawing.Size = CType(System.Windows.Forms.TextRenderer.MeasureText(CStr(i + 1), HFont), Size)
+                Dim sz As System.Drawing.Size = System.Windows.Forms.TextRenderer.MeasureText(CStr(i + 1), HFont)
                 System.Windows.Forms.ControlPaint.DrawBorder3D(g, i * CellWidth + LeftHeadWidth, 0, CellWidth, TopHeadHeight, Windows.Forms.Border3DStyle.Raised)
                 g.DrawString(CStr(i + 1), HFont, HTxtBrush, CType(i * CellWidth + LeftHeadWidth + (CellWidth - sz.Width) / 2, Single), CType((TopHeadHeight - sz.Height) / 2, Single))
                 ' Grid lines sit on the last pixel column of each cell, so the next cell's fill
@@ -184,7 +184,7 @@ Public Class EIADataShower
             Next
             Dim t As String = LeftHeadNameString
             For i = 0 To 7
-                Dim sz As System.Drawing.Size = CType(System.Windows.Forms.TextRenderer.MeasureText(CStr(t.Chars(i)), HFont), Size)
+                Dim sz As System.Drawing.Size = System.Windows.Forms.TextRenderer.MeasureText(CStr(t.Chars(i)), HFont)
                 System.Windows.Forms.ControlPaint.DrawBorder3D(g, 0, i * CellHeight + TopHeadHeight, LeftHeadWidth, CellHeight, Windows.Forms.Border3DStyle.Raised)
                 g.DrawString(CStr(t.Chars(i)), HFont, HTxtBrush, CType((LeftHeadWidth - sz.Width) / 2, Single), CType(i * CellHeight + TopHeadHeight + (CellHeight - sz.Height) / 2, Single))
                 g.DrawLine(GridPen, LeftHeadWidth, (i + 1) * CellHeight + TopHeadHeight - 1, Me.Width, (i + 1) * CellHeight + TopHeadHeight - 1)
@@ -318,7 +318,7 @@ Public Class EIADataShower
 
     Private Sub DrawdoubleData(ByVal CU As stCellUnit)
         ' Any failure, such as an index outside 8×12, skips drawing this cell without raising.
-        On Error GoTo L0
+        On Error GoTo SkipCell
         Dim ValueRect As RectangleF
         Dim valueStr As String = Nothing
         Dim SpecID As String
@@ -399,7 +399,7 @@ Public Class EIADataShower
             Exit Sub
         End If
         g.DrawString(valueStr, DFont, NewBrush, ValueRect, DataStrFormat)
-L0:
+SkipCell:
     End Sub
 
     '选择单元格

@@ -1769,7 +1769,7 @@ Finish:
             For k = 0 To np - 1
                 Temp = 0
                 For i = 0 To n - 1
-                    Temp += a(i) * CDbl(Data(k).X) ^ i
+                    Temp += a(i) * Data(k).X ^ i
                 Next
                 SSE += (Data(k).Y - Temp) ^ 2
                 YMean += Data(k).Y / np

@@ -248,7 +248,7 @@ err_handle:
     ''' new record.
     ''' </summary>
     Public Function SaveSolution(ByVal Sol As stSysSolution, ByVal StrFileName As String) As Boolean
-        On Error GoTo L0
+        On Error GoTo err_handle
         Sol.FileType = SolutionFileType
         Sol.Version = SolutionFileVersion
         FileOpen(1, StrFileName, OpenMode.Output)
@@ -258,7 +258,7 @@ err_handle:
         FileClose(1)
         SaveSolution = True
         Exit Function
-L0:
+err_handle:
         FileClose(1)
         MsgBox(Err.Description, MsgBoxStyle.Critical, "方案保存出错")
         SaveSolution = False

@@ -105,7 +105,7 @@ Public Class clsDataInputOutput
                     Dim arrStrs(,) As Object, i As Integer, j As Integer, strline As String
 
                     Dim k As Integer, a As Integer
-                    Dim HasFormNameString As Boolean
+                    Dim HasRowLabels As Boolean
 
 
                     mybooks = xlApp.Workbooks.Open(ParFileName)
@@ -128,7 +128,7 @@ Public Class clsDataInputOutput
                                     If "A" <> mysheets.Cells(k, 1).Value = False Then
                                         If "B" = mysheets.Cells(k + 1, 1).Value Then
                                             a = k
-                                            HasFormNameString = True
+                                            HasRowLabels = True
                                             Exit For
                                         End If
                                     End If
@@ -136,11 +136,11 @@ Public Class clsDataInputOutput
                             End If
                         Next
                     Catch ex As Exception
-                        HasFormNameString = False
+                        HasRowLabels = False
                     End Try
 
 
-                    If HasFormNameString Then
+                    If HasRowLabels Then
                         ' B{a}:M{a+7} is the 8×12 block to the right of the row labels.
                         arrStrs = mysheets.Range("B" & CStr(a), "M" & CStr(a + 7)).Value
                     Else
@@ -285,7 +285,7 @@ Public Class clsDataInputOutput
                 Case 1 '只导出浓度数据
                     For i = 0 To 7
                         If pIsIncludeTblTittle Then
-                            st.Write(CStr(Chr(65 + i)) & Space(1))
+                            st.Write(Chr(65 + i) & Space(1))
                         End If
                         For j = 0 To 11
                             ' Concentrations are rounded to 3 places and written comma-terminated.
@@ -298,7 +298,7 @@ Public Class clsDataInputOutput
                 Case 2 '导出全部数据
                     For i = 0 To 7
                         If pIsIncludeTblTittle Then
-                            st.Write(CStr(Chr(65 + i)) & " ")
+                            st.Write(Chr(65 + i) & " ")
                         End If
                         For j = 0 To 11
                             TempValue = FinialData_OD(i, j)
@@ -319,7 +319,7 @@ Public Class clsDataInputOutput
                     End If
                     For i = 0 To 7
                         If pIsIncludeTblTittle Then
-                            st.Write(CStr(Chr(65 + i)) & Space(1))
+                            st.Write(Chr(65 + i) & Space(1))
                         End If
                         For j = 0 To 11
                             TempStr = Math.Round(FinialData_VL(i, j), 3)
@@ -330,7 +330,7 @@ Public Class clsDataInputOutput
                 Case Else '只导出光度分析值
                     For i = 0 To 7
                         If pIsIncludeTblTittle Then
-                            st.Write(CStr(Chr(65 + i)) & " ")
+                            st.Write(Chr(65 + i) & " ")
                         End If
                         For j = 0 To 11
                             TempValue = FinialData_OD(i, j)

@@ -164,19 +164,19 @@ Public Class clsGeneralReader
                 Dim mRegPara As New Regex(DataRegExStr, RegexOptions.IgnoreCase)
                 Dim strPartData As String = ""
                 Dim MReader As New IO.StringReader(strRsData)
-                Dim strSearchingHodler As String
-                Dim strReplaceHodler As String
+                Dim strOverflowText As String
+                Dim strOverflowValue As String
                 Dim sngMult As Single
                 ' A pattern with a literal decimal point reads values as they are. Otherwise four
                 ' digits are scaled, e.g. "1234" × 0.001 = 1.234.
                 If InStr(DataRegExStr, "\.") <> 0 Then
                     sngMult = 1
-                    strSearchingHodler = "*.***"
-                    strReplaceHodler = "9.999"
+                    strOverflowText = "*.***"
+                    strOverflowValue = "9.999"
                 Else
                     sngMult = 0.001
-                    strSearchingHodler = "****"
-                    strReplaceHodler = "9999"
+                    strOverflowText = "****"
+                    strOverflowValue = "9999"
                 End If
 
                 Dim myMatches As MatchCollection
@@ -187,7 +187,7 @@ Public Class clsGeneralReader
                     If strPartData Is Nothing Then Exit While
                     ' Overflow cells arrive as asterisks. Replacing them lets them match the
                     ' pattern, and either form ends up as 9.999.
-                    strPartData = strPartData.Replace(strSearchingHodler, strReplaceHodler)
+                    strPartData = strPartData.Replace(strOverflowText, strOverflowValue)
                     myMatches = mRegPara.Matches(strPartData)
                     ' Only lines with exactly 12 matches count as plate rows. Headers and other
                     ' lines are skipped without advancing the row.

@@ -69,15 +69,15 @@ Public Class clsHumaReader
             RowNum = 0
             ptl = 0
             strTemp = ""
-            Dim myMobjectes As MatchCollection = mRegPara.Matches(Me.strRsData, ptl)
-            For i = 0 To myMobjectes.Count - 1
+            Dim LabelMatches As MatchCollection = mRegPara.Matches(Me.strRsData, ptl)
+            For i = 0 To LabelMatches.Count - 1
                 Try
                     ' A label repeated right after itself is skipped, so the first value read for
                     ' that well is kept.
-                    If strTemp = myMobjectes(i).Groups(0).Value Then
+                    If strTemp = LabelMatches(i).Groups(0).Value Then
 
                     Else
-                        strTemp = myMobjectes(i).Groups(0).Value
+                        strTemp = LabelMatches(i).Groups(0).Value
                         ' 'A' (65) maps to row 0. IgnoreCase lets lowercase labels match, but they
                         ' map past row 7 and are skipped.
                         RowNum = Asc(strTemp(0)) - 65
@@ -88,7 +88,7 @@ Public Class clsHumaReader
                         If ColNum > 11 Then Continue For
                         ' Mid is 1-based and Index is 0-based, so the six-character value starts
                         ' 21 characters after the first character of the label.
-                        strRsValue = Mid(strRsData, myMobjectes(i).Index + &H16, 6)
+                        strRsValue = Mid(strRsData, LabelMatches(i).Index + 22, 6)
                         FinialData_OD(RowNum, ColNum) = CDbl(strRsValue)
                     End If
                 Catch ex As Exception

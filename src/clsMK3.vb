@@ -363,7 +363,7 @@ Public Class clsMK3
     End Try
   End Function
   Public Function GetReaderInfo() As Boolean
-    On Error GoTo L0
+    On Error GoTo err_handle
     Select Case pMStatus
       Case enuMStatus.DisConnect
         Dim mr As MsgBoxResult = MsgBox("酶标仪未连接！是否联机？", MsgBoxStyle.YesNo, "联机错误")
@@ -390,7 +390,7 @@ Public Class clsMK3
         GetReaderInfo = True
     End Select
     Exit Function
-L0:
+err_handle:
     strReaderInfo = "获取信息失败"
     GetReaderInfo = False
 

@@ -66,20 +66,20 @@ Public Class clsRayto
         Dim OD As String
         Dim k As Integer
         k = strRsData.Length / 96
-        Dim strFilter As String = "ABCDEFGH"
+        Dim RowLetters As String = "ABCDEFGH"
         Dim sPos As Integer, ePos As Integer
         sPos = 1 : ePos = 1
         ClearResultData()
-        Dim itemp As String
+        Dim WellLabel As String
         For j = 0 To 7
           For i = 0 To 11
-            itemp = "," & strFilter.Chars(j) & (i + 1).ToString & ","
+            WellLabel = "," & RowLetters.Chars(j) & (i + 1).ToString & ","
             ' Each label is looked for after the previous value. A well whose label is not found
             ' is skipped and keeps what ClearResultData left.
-            sPos = FindPos(strRsData, itemp, ePos + 1)
+            sPos = FindPos(strRsData, WellLabel, ePos + 1)
             If sPos < 1 Then
-              sPos = FindPos(strRsData, itemp, 1)
-              If sPos < 1 Then GoTo L0
+              sPos = FindPos(strRsData, WellLabel, 1)
+              If sPos < 1 Then GoTo NextWell
             End If
             ' The label's closing comma counts as the first of the seven, so the value read is the
             ' five characters after the sixth comma following the label.
@@ -96,7 +96,7 @@ Public Class clsRayto
                 FinialData_OD(j, i) = 9.999
               End Try
             End If
-L0:
+NextWell:
           Next
         Next
         If j > 7 Then

@@ -287,11 +287,10 @@ Public Class frmMain
         '更新历史记录文件
         Try
             Dim iCount As Integer
-            Dim iMax As Integer
             iCount = Me.mnuRecentData.DropDownItems.Count
             If iCount > 10 Then
-                For iMax = iCount - 1 To 10 Step -1
-                    Me.mnuRecentData.DropDownItems.RemoveAt(iMax)
+                For i = iCount - 1 To 10 Step -1
+                    Me.mnuRecentData.DropDownItems.RemoveAt(i)
                 Next
                 iCount = Me.mnuRecentData.DropDownItems.Count
             End If
@@ -300,8 +299,8 @@ Public Class frmMain
             ' missing files are dropped.
             Using sw As StreamWriter = New StreamWriter(DataHistoryList)
                 Dim ts As String = NewFile
-                For iMax = 0 To iCount - 1
-                    ts = Me.mnuRecentData.DropDownItems(iMax).Tag
+                For i = 0 To iCount - 1
+                    ts = Me.mnuRecentData.DropDownItems(i).Tag
                     ' Paths under DataPathDefaults are stored relative to it. For example, with
                     ' "C:\App\Data\" as the base, "C:\App\Data\S1\a.txt" is written as "S1\a.txt".
                     If InStr(ts, DataPathDefaults, CompareMethod.Binary) = 1 Then

@@ -16,10 +16,10 @@ Public Class frmSetSol
     '检查样品列表格式是否正确
     Public Function CheckSampleList(ByVal str As String) As Boolean
         ' Accepts a comma-separated list of wells A1 to H12 on an 8 x 12 plate; an empty or blank
-        ' list is valid. For example, "H12" gives x = 7 and y = 11. Any failing token jumps to L1
-        ' and returns False: an empty token from "A1,,B2" or a trailing comma, a lowercase letter,
-        ' or a space after a comma. Repeated wells are not rejected.
-        On Error GoTo L1
+        ' list is valid. For example, "H12" gives x = 7 and y = 11. Any failing token jumps to
+        ' Invalid and returns False: an empty token from "A1,,B2" or a trailing comma, a lowercase
+        ' letter, or a space after a comma. Repeated wells are not rejected.
+        On Error GoTo Invalid
         Dim s() As String = Nothing, i As Integer
         Dim x, y As Integer
         str = str.Trim
@@ -31,12 +31,12 @@ Public Class frmSetSol
             ' Row letter A to H maps to 0 to 7 by character code; 'a' gives 32 and fails.
             x = Asc(s(i)(0)) - 65 '得到X位置
             ' Column number 1 to 12 maps to 0 to 11. Non-numeric text makes CInt throw and lands
-            ' on L1.
+            ' on Invalid.
             y = CInt(Mid(s(i), 2)) - 1
-            If x < 0 OrElse x > 7 OrElse y < 0 OrElse y > 11 Then GoTo L1
+            If x < 0 OrElse x > 7 OrElse y < 0 OrElse y > 11 Then GoTo Invalid
         Next
         Return True
-L1:
+Invalid:
         Return False
     End Function
 
@@ -92,7 +92,7 @@ L1:
                 End Select
             Next
             ' Reached only when no group was closed. Unbalanced brackets fail here, and balanced
-            ' but misordered ones such as ")(" fall through to L1 and also return False.
+            ' but misordered ones such as ")(" fall through to Invalid and also return False.
             If BracketLeft <> BracketRight Then
                 Return False
             End If
@@ -135,7 +135,7 @@ L1:
 
         End If
 
-L1:
+Invalid:
         Return IsOK
     End Function
 

@@ -185,7 +185,7 @@ Err_:
         AutoExeCmd()
     End Sub
 
-    Private Sub ComboBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbBaudRate.SelectedIndexChanged
+    Private Sub cmbBaudRate_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbBaudRate.SelectedIndexChanged
         MySp.BaudRate = cmbBaudRate.GetItemText(cmbBaudRate.SelectedItem)
     End Sub
 

@@ -101,13 +101,13 @@ Public Class frmTestReader
             Dim matchResult As MatchCollection
             Dim i As Integer
             Dim k As Integer
-            Dim div As Single
+            Dim Multiplier As Single
             ' A pattern containing "\." captures the decimal point, so values are used as read;
             ' otherwise the digits are taken as thousandths, e.g. "1234" times 0.001 gives 1.234.
             If InStr(txtDataRegEx.Text, "\.") > 0 Then
-                div = 1
+                Multiplier = 1
             Else
-                div = 0.001
+                Multiplier = 0.001
             End If
             k = 0
             ' Fills at most 8 rows; only lines with exactly 12 matches count as a row, so header
@@ -119,7 +119,7 @@ Public Class frmTestReader
                 If matchResult.Count = 12 Then
                     For i = 0 To 11
                         Try
-                            FinialData_OD(k, i) = CDbl(matchResult.Item(i).Groups.Item(1).Value()) * div
+                            FinialData_OD(k, i) = CDbl(matchResult.Item(i).Groups.Item(1).Value()) * Multiplier
                         Catch ex As Exception
                             ' 9.999 marks a cell whose captured text would not convert.
                             FinialData_OD(k, i) = 9.999
@@ -174,7 +174,7 @@ Public Class frmTestReader
         Next
         Dim o As New DataTable()
         o.Columns.Add("DisplayName")
-        o.Columns.Add("CodePage", Type.GetType("System.Int32"))
+        o.Columns.Add("CodePage", GetType(Integer))
         For Each info As EncodingInfo In Encoding.GetEncodings()
             o.Rows.Add(info.DisplayName, info.CodePage)
         Next
@@ -294,14 +294,14 @@ Errorhandler:
         Try
             Dim myRegex As New Regex(txtDataRegEx.Text, RegexOptions.IgnoreCase)
             Dim strData As String = InputBox("请按您的酶标仪格式输入一个数据，例如【 1.234】或【-1.234】等", "数据测试", " 1.234")
-            Dim div As Single
+            Dim Multiplier As Single
             If InStr(txtDataRegEx.Text, "\.") > 0 Then
-                div = 1
+                Multiplier = 1
             Else
-                div = 0.001
+                Multiplier = 0.001
             End If
             ' With the default " 1.234" and a pattern containing "\.", the result is 1.234.
-            Dim result As Double = CDbl(myRegex.Match(strData).Groups(1).Value()) * div
+            Dim result As Double = CDbl(myRegex.Match(strData).Groups(1).Value()) * Multiplier
             MsgBox("您输入的是：【" & strData & "】" & vbCrLf & "分析得到的数字是：【" & Math.Round(result, 3) & "】" & vbCrLf & "如果不正确请您检查输入的值或修改数据格式", MsgBoxStyle.Information, "该值是否正确?")
         Catch ex As Exception
             MsgBox(ex.Message)
@@ -371,8 +371,8 @@ Errorhandler:
                 Dim RsCol As Integer = 1
                 ClearResultData()
 
-                Dim partern As String = "1[A-H]-[ |1][1-2]"
-                Dim Rgx As New Regex(partern, RegexOptions.IgnoreCase)
+                Dim Pattern As String = "1[A-H]-[ |1][1-2]"
+                Dim Rgx As New Regex(Pattern, RegexOptions.IgnoreCase)
                 Dim myRow As Integer
                 Dim myCol As Integer
                 Dim teststr As String = ""
