@@ -1,6 +1,6 @@
 ''' <summary>
-''' Job 9 (calculate per method) through ModCalculate.CalculateFinialData, with plates made from a
-''' known curve; job 11 (the curve tab) through frmMain.
+''' Calculating per method through ModCalculate.CalculateFinialData, with plates made from a known
+''' curve; the curve tab through frmMain.
 ''' </summary>
 Public Class CalculateTests
 

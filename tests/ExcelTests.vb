@@ -1,7 +1,7 @@
 Imports NPOI.HSSF.UserModel
 Imports NPOI.SS.UserModel
 
-''' <summary>Jobs 8 and 13: an .xls plate loaded and results saved as .xls from the main window.</summary>
+''' <summary>An .xls plate loaded and results saved as .xls from the main window.</summary>
 Public Class ExcelTests
     Inherits JobsTest
 

@@ -1,4 +1,4 @@
-''' <summary>Jobs 7, 10, 11, 12 and 15: loading a .txt plate, the views, the curve image, saving.</summary>
+''' <summary>Loading a .txt plate, the views, the curve image, saving.</summary>
 Public Class JobsDataTests
     Inherits JobsTest
 

@@ -1,4 +1,4 @@
-''' <summary>Jobs 22, 23 and 25: registration, about, and the hand-offs to other programs.</summary>
+''' <summary>Registration, about, and the hand-offs to other programs.</summary>
 Public Class JobsHelpTests
     Inherits JobsTest
 

@@ -1,4 +1,4 @@
-''' <summary>Jobs 5 and 6: system setup and the reader data test tool.</summary>
+''' <summary>System setup and the reader data test tool.</summary>
 Public Class JobsSetupTests
     Inherits JobsTest
 

@@ -1,4 +1,4 @@
-''' <summary>Jobs 2 to 4: the solution editor, its well layout, and loading a solution.</summary>
+''' <summary>The solution editor, its well layout, and loading a solution.</summary>
 Public Class JobsSolutionTests
     Inherits JobsTest
 
