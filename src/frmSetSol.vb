@@ -45,14 +45,14 @@ Invalid:
         Dim InBracket As Boolean
         Dim BracketLeft As Integer, BracketRight As Integer
         Dim ArithmeticOperators As String
-        Dim BeginOperators As String
+        Dim OperandChars As String
         Dim ChildExpression As String
         Dim i As Integer
-        Dim NewLstChar As String
+        Dim Operand As String
         Dim IsOK As Boolean
 
         ArithmeticOperators = "*+-/"
-        BeginOperators = "0123456789."
+        OperandChars = "0123456789."
         ChildExpression = ""
         InBracket = False
 
@@ -98,7 +98,7 @@ Invalid:
             End If
         Else
             '字符检查
-            NewLstChar = ""
+            Operand = ""
             ' '*', '+' and '/' may not start the expression, and no operator may end it. A leading
             ' '-' is allowed and is skipped by starting at index 1.
             If InStr("*+/", str(0)) OrElse InStr(ArithmeticOperators, str(str.Length - 1)) Then
@@ -113,25 +113,25 @@ Invalid:
                         Return False
                     Else
                         Try
-                            If NewLstChar.Length < 1 OrElse Not IsNumeric(NewLstChar) Then
+                            If Operand.Length < 1 OrElse Not IsNumeric(Operand) Then
                                 Return False
                             Else
-                                NewLstChar = ""
+                                Operand = ""
                             End If
                         Catch ex As Exception
                             Return False
                         End Try
                     End If
 
-                ElseIf InStr(BeginOperators, str(i)) Then
-                    NewLstChar += str(i)
+                ElseIf InStr(OperandChars, str(i)) Then
+                    Operand += str(i)
                 Else
                     ' Any other character fails, including spaces and letters that were not
                     ' replaced.
                     Return False
                 End If
             Next
-            Return NewLstChar.Length > 0 AndAlso IsNumeric(NewLstChar)
+            Return Operand.Length > 0 AndAlso IsNumeric(Operand)
 
         End If
 

@@ -159,7 +159,7 @@ Public Class frmTestReader
             cmbPortSelector.Items.Add("COM" & i)
         Next
         cmbDataReceived.SelectedIndex = 0
-        ' Index 6 is "9600", 653 picks "8" data bits and 654 picks "1" stop bit.
+        ' Index 6 is "9600", index 3 picks "8" data bits and index 1 picks "1" stop bit.
         cmbBaudRate.SelectedIndex = 6
         cmbDataBits.SelectedIndex = 3
         cmbStopBits.SelectedIndex = 1
