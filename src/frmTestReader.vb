@@ -355,8 +355,8 @@ Errorhandler:
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Try
-            Dim MsgResult As DialogResult = OpenFileDialog1.ShowDialog()
-            If MsgResult = DialogResult.OK Then
+            Dim dlgRst As DialogResult = OpenFileDialog1.ShowDialog()
+            If dlgRst = DialogResult.OK Then
                 Dim myFile As String = OpenFileDialog1.FileName
                 byteRsData = My.Computer.FileSystem.ReadAllBytes(myFile)
                 Dim rEncode As Encoding = Encoding.GetEncoding(CmbEncoding.SelectedValue)
